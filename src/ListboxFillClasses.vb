@@ -85,7 +85,7 @@ End Class
             If filename = "" Then
                 filename = StartupWebsiteFilename
             End If
-            TelveRia.saveSoapData(filename, Me)
+            HH_ObjectFileHandler.saveSoapData(filename, Me)
             Return Me.Count
         Catch ex As Exception
             MessageBox.Show("Error Saving Website List:" & vbCrLf & vbCrLf & ex.ToString)
@@ -99,7 +99,7 @@ End Class
             End If
             Dim fi As New IO.FileInfo(filename)
             If fi.Exists Then
-                Return CType(TelveRia.loadSoapData(filename), WebsiteLinkList)
+                Return CType(HH_ObjectFileHandler.loadSoapData(filename), WebsiteLinkList)
             Else
                 Return Nothing
             End If

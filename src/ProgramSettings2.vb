@@ -60,13 +60,13 @@ Imports System.IO
         PlayListCollectionFileName = Globals.StartupPlaylistCollectionFileName
         RadioStationsFilename = Globals.StartupRadioStationsFilename
         DeviceToPlay = Globals.PlayMode
-        TelveRia.saveSoapData(filename, Me)
+        HH_ObjectFileHandler.saveSoapData(filename, Me)
 
         MinimizeFloatingRadios = Globals.MainForm.mnuMinimizeFloatingRadio.Checked
         UseMultipleAudioWindows = Globals.PermitMultipleAudioWindows
         DoubleClickOpensPodcastList = Globals.DoubleClickOpensPodcastList
         UseTabs = Globals.ShowTabs
-        TelveRia.saveSoapData(filename, Me)
+        HH_ObjectFileHandler.saveSoapData(filename, Me)
 
     End Sub
 
@@ -83,7 +83,7 @@ Imports System.IO
             Dim fi As New FileInfo(Filename)
             If fi.Exists Then
                 Dim ret As ProgramSettings2
-                ret = CType(TelveRia.loadSoapData(Filename), ProgramSettings2)
+                ret = CType(HH_ObjectFileHandler.loadSoapData(Filename), ProgramSettings2)
                 Return ret
             Else
                 Return Nothing
@@ -123,7 +123,7 @@ End Class
         StartupSubscriptionFileName = Globals.StartupSubscriptionFileName
 
         StartupSubscriptionFileName = Globals.StartupSubscriptionFileName
-        TelveRia.saveSoapData(filename, Me)
+        HH_ObjectFileHandler.saveSoapData(filename, Me)
     End Sub
 
     Friend Function GetSettings() As ProgramSettings
@@ -135,7 +135,7 @@ End Class
             Dim fi As New FileInfo(Filename)
             If fi.Exists Then
                 Dim ret As ProgramSettings
-                ret = CType(TelveRia.loadSoapData(Filename), ProgramSettings)
+                ret = CType(HH_ObjectFileHandler.loadSoapData(Filename), ProgramSettings)
                 Return ret
             Else
                 Return Nothing

@@ -66,7 +66,7 @@ Imports System.IO
             If filename = "" Then
                 filename = StartupRadioStationsFilename
             End If
-            TelveRia.saveSoapData(filename, Me)
+            HH_ObjectFileHandler.saveSoapData(filename, Me)
             Return Me.Count
         Catch ex As Exception
             MessageBox.Show("Error Saving Website List:" & vbCrLf & vbCrLf & ex.ToString)
@@ -80,7 +80,7 @@ Imports System.IO
             End If
             Dim fi As New IO.FileInfo(filename)
             If fi.Exists Then
-                Return CType(TelveRia.loadSoapData(filename), RadioStationList)
+                Return CType(HH_ObjectFileHandler.loadSoapData(filename), RadioStationList)
             Else
                 Return Nothing
             End If

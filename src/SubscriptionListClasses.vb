@@ -92,7 +92,7 @@ Imports System.Text
                     pcast.PodCastArrayList.Clear()
                 End If
             Next
-            TelveRia.saveSoapData(filename, Me)
+            HH_ObjectFileHandler.saveSoapData(filename, Me)
             Return Me.Count
         Catch ex As Exception
             MessageBox.Show("Error in Function 'Save':" & vbCrLf & vbCrLf & ex.ToString)
@@ -114,7 +114,7 @@ Imports System.Text
             End If
             Dim fi As New IO.FileInfo(filename)
             If fi.Exists Then
-                Return CType(TelveRia.loadSoapData(filename), SubscriptionList)
+                Return CType(HH_ObjectFileHandler.loadSoapData(filename), SubscriptionList)
             Else
                 Return Nothing
             End If

@@ -15,7 +15,7 @@ Partial Public Class frmContainer
 
 #Region " INITIALIZATION PROCEDURES "
 
-    Private Sub frmContainer_Load(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub frmContainer_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         '-- initialize items
 
         Try
@@ -152,7 +152,7 @@ Partial Public Class frmContainer
 #End Region
 #Region " process main form closing "
     '-- gets here before main form handler. This form's close ends the program;
-    Private Sub frmContainer_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs)
+    Private Sub frmContainer_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
         '-- makes sure current file info is sent to correct file (even after 'save as')
         If CurrentSubscriptionListFilename = "" Then CurrentSubscriptionListFilename = StartupSubscriptionFileName
         Me.PopulateSubcriptionListFromListBox(Me.lstSubscriptions, Me.CurrentSubscriptionList)
@@ -197,7 +197,7 @@ Partial Public Class frmContainer
 #End Region
 #Region " subscriptions popup menu handlers "
 
-    Friend  CurrentSubscriptionList As SubscriptionList
+    Friend  CurrentSubscriptionList As New SubscriptionList
     Friend  Podcasts As frmPodcasts
     Friend  ChannelForDisplay As PodcastChannel
     Friend  CurrentSubscriptionListFilename As String
@@ -229,7 +229,7 @@ Partial Public Class frmContainer
         Me.SubscriptionListBoxSynchronized = True
     End Sub
 
-    Private Sub btnDeleteSubscription_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub btnDeleteSubscription_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnDeleteSubscription.Click
         Try
             If lstSubscriptions.Items.Count = 0 Then Exit Sub
 
@@ -251,7 +251,7 @@ Partial Public Class frmContainer
             MessageBox.Show("Error in 'btnDeleteSubscription'" & ControlChars.CrLf & ControlChars.CrLf & ex.ToString)
         End Try
     End Sub
-    Private Sub btnVisitWebsite_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub btnVisitWebsite_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnVisitWebsite.Click
         If lstSubscriptions.SelectedItem Is Nothing Then Exit Sub
         'let's see if we put the wait cursor up for this ...
         Me.Cursor = System.Windows.Forms.Cursors.WaitCursor
@@ -317,7 +317,7 @@ Partial Public Class frmContainer
         podcasts.txtChannelDescription.Text = CurrentSubscription.Channel.ChannelDescription
         podcasts.Show()
     End Sub
-    Private Sub BtnListPodcasts_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub BtnListPodcasts_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles BtnListPodcasts.Click
         Try
             If lstSubscriptions.Items.Count = 0 Then Exit Sub
             Me.Cursor = System.Windows.Forms.Cursors.WaitCursor
@@ -363,13 +363,13 @@ Partial Public Class frmContainer
         lblSubscriptionsCount.Text = CStr(lstSubscriptions.Items.Count)
     End Sub
 
-    Private Sub lstSubscriptions_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub lstSubscriptions_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles lstSubscriptions.SelectedIndexChanged
         If lstSubscriptions.SelectedItem Is Nothing Then Exit Sub
 
         txtChannelDescription.Text = CType(lstSubscriptions.SelectedItem, Subscription).Channel.ChannelDescription.Trim
         Me.Text = CType(lstSubscriptions.SelectedItem, Subscription).Channel.ChannelTitle.Trim
     End Sub
-    Private Sub btnAddSubscription_THREADED_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub btnAddSubscription_THREADED_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnAddSubscription.Click
         Dim subscription1 As New frmSubscription
         Dim doc As New Xml.XmlDocument
         doc.XmlResolver = Nothing
@@ -421,7 +421,7 @@ Partial Public Class frmContainer
     End Sub
 
 
-    Private Sub btnClearList_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnClearList_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnClearList.Click
         Dim t As String = "Delete all subscriptions from the list?"
         Dim ans As DialogResult = MessageBox.Show(t, MainForm.Text, MessageBoxButtons.YesNo)
         If ans = DialogResult.Yes Then
@@ -431,7 +431,7 @@ Partial Public Class frmContainer
             Dim ret As Integer = CurrentSubscriptionList.Save(CurrentSubscriptionListFilename)
         End If
     End Sub
-    Private Sub btnBrowseForPodcasts_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub btnBrowseForPodcasts_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnBrowseForPodcasts.Click
         If SiteBrowserOpen = False Then
             PodcastSiteListForm = New frmPodcastDirectoryWebsites
             PodcastSiteListForm.MdiParent = Me
@@ -445,16 +445,16 @@ Partial Public Class frmContainer
     End Sub
 #End Region
 #Region " yet more new menu items suitable for toolbar "
-    Private Sub btnQuit_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub btnQuit_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnQuit.Click
         Me.Close()
     End Sub
 
-    Private Sub btnPlayPodcastFile_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub btnPlayPodcastFile_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnPlayPodcastFile.Click
         If AudioPlayerDisplay Is Nothing Then AudioPlayerDisplay = New DisplayAudioPlayer
         AudioPlayerDisplay.PlayLocalFile()
 
     End Sub
-    Private Sub mnuOpenSubscriptionFile_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub mnuOpenSubscriptionFile_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuOpenSubscriptionFile.Click
         Try
             Dim ofd As New OpenFileDialog()
             ofd.Filter = "Subscription list files (*.sub)|*.sub|all files (*.*)|*.*"
@@ -471,7 +471,7 @@ Partial Public Class frmContainer
             MessageBox.Show("Error in Function 'Load':" & ControlChars.CrLf & ControlChars.CrLf & ex.ToString)
         End Try
     End Sub
-    Private Sub mnuSaveSubscriptionFileAs_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub mnuSaveSubscriptionFileAs_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuSaveSubscriptionFileAs.Click
         '-- save current list
         '   !! if another menu modifies the current subscription list, then it will be saved out
         '   !! with this current save!
@@ -491,23 +491,23 @@ Partial Public Class frmContainer
         End Try
     End Sub
 
-    Private Sub mnuQuit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuQuit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuQuit.Click
         Me.btnQuit.PerformClick()
     End Sub
 
-    Private Sub mnuListPodcasts_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuListPodcasts_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuListPodcasts.Click
         Me.BtnListPodcasts.PerformClick()
     End Sub
 
-    Private Sub mnuVisitWebsite_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuVisitWebsite_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuVisitWebsite.Click
         Me.btnVisitWebsite.PerformClick()
     End Sub
 
-    Private Sub mnuDeleteSubscription_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuDeleteSubscription_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuDeleteSubscription.Click
         Me.btnDeleteSubscription.PerformClick()
     End Sub
 
-    Private Sub mnuPlayPodcastFile_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuPlayPodcastFile_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuPlayPodcastFile.Click
         Me.btnPlayPodcastFile.PerformClick()
     End Sub
     Friend Sub PlayPodcastFile(ByVal filename As String, Optional ByVal DisplayText As String = "",
@@ -533,7 +533,7 @@ Partial Public Class frmContainer
         End Try
     End Sub
 
-    Friend Shared AudioPlayerDisplay As DisplayAudioPlayer
+    Friend Shared AudioPlayerDisplay As New DisplayAudioPlayer
 
     Private Sub btnDisplayTuner_Click_WORKING_FOR_PODCASTS_ONLY(ByVal sender As Object, ByVal e As System.EventArgs)
         If AudioPlayerDisplay Is Nothing Then AudioPlayerDisplay = New DisplayAudioPlayer
@@ -564,12 +564,12 @@ Partial Public Class frmContainer
         Clipboard.SetDataObject(s.FeedUrl, False)
     End Sub
 
-    Private Sub mnuCopyFeedUrl_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuCopyFeedUrl_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuCopyFeedUrl.Click
         Dim s As Subscription = CType(Me.lstSubscriptions.SelectedItem, Subscription)
         CopyFeedUrlToClipBoard(s)
     End Sub
 
-    Private Sub mnuFileCopyFeedUrl_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuFileCopyFeedUrl_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuFileCopyFeedUrl.Click
         Dim s As Subscription = CType(Me.lstSubscriptions.SelectedItem, Subscription)
         CopyFeedUrlToClipBoard(s)
     End Sub
@@ -578,20 +578,20 @@ Partial Public Class frmContainer
 
 #Region " MDI Fucntions - Added 04/30/2006"
 
-    Private Sub MnuTileHorizontal_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub MnuTileHorizontal_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuTileHorizontal.Click
         Me.LayoutMdi(MdiLayout.TileHorizontal)
     End Sub
 
-    Private Sub MnuCascade_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub MnuCascade_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuCascade.Click
         Me.LayoutMdi(MdiLayout.Cascade)
     End Sub
 
-    Private Sub MnuTileVertical_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub MnuTileVertical_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuTileVertical.Click
         Me.LayoutMdi(MdiLayout.TileVertical)
     End Sub
 
 
-    Private Sub MnuCloseAll_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub MnuCloseAll_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuCloseAll.Click
         '-- close everything EXCEPT this parent form.
         '-- the parent form HAS to be closed by the exec, not threads running in EVENTS
 
@@ -612,7 +612,7 @@ Partial Public Class frmContainer
         End Try
     End Sub
 
-    Private Sub mnuAbout_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuAbout_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuAbout.Click
         Dim t1 As New frmTitle2
         t1.FromAboutMenu = True
         t1.ShowDialog()

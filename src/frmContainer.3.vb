@@ -21,13 +21,13 @@ Partial Public Class frmContainer
 
 #Region " Form Objects "
 
-    Friend DownloadFormsCollection As Collection
+    Friend DownloadFormsCollection As New Collection
 
 #End Region
 
 #Region " Ignore this code "
 
-    Private Sub mnuMultipleRadios_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuMultipleRadios_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuMultipleRadios.Click
         If mnuMultipleRadios.Checked Then
             mnuMultipleRadios.Checked = False
             mnuSingleradio.Checked = True
@@ -38,7 +38,7 @@ Partial Public Class frmContainer
         MdiRadioDisplay = mnuMultipleRadios.Checked
     End Sub
 
-    Private Sub mnuSingleradio_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuSingleradio_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuSingleradio.Click
         If mnuSingleradio.Checked Then
             mnuMultipleRadios.Checked = True
             mnuSingleradio.Checked = False
@@ -49,7 +49,7 @@ Partial Public Class frmContainer
         MdiRadioDisplay = mnuMultipleRadios.Checked
     End Sub
 
-    Private Sub mnuRadioOptions_Popup(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub mnuRadioOptions_Popup(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuRadioOptions.Popup
         If MdiRadioDisplay Then
             mnuMultipleRadios.Checked = True
         Else
@@ -72,7 +72,7 @@ Partial Public Class frmContainer
 
 #Region " File menu "
 
-    Private Sub mnuListenWithRadio_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuListenWithRadio_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuListenWithRadio.Click
         btnDisplayTuner.PerformClick()
     End Sub
 
@@ -80,11 +80,11 @@ Partial Public Class frmContainer
 
 #Region " Options menu "
 
-    Private Sub mnuAddSubscription_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuAddSubscription_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuAddSubscription.Click
         btnAddSubscription.PerformClick()
     End Sub
 
-    Private Sub mnuSelectPodcastDirectory_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuSelectPodcastDirectory_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuSelectPodcastDirectory.Click
         Try
             Dim FolderDialog As New FolderBrowserDialog
             FolderDialog.Description = "Select a directory for saving downloaded podcast files:"
@@ -100,7 +100,7 @@ Partial Public Class frmContainer
 
 #Region " Context menu stuff for the ListBox "
 
-    Private Sub mnuSortList_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuSortList_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuSortList.Click
         'This technique for sorting is worth noting, because most of the time, having
         'a listbox sorted is completely unnecessary. This one time it's needed (since
         'the list box only reorganizes every time the podcast program is restarted).
@@ -109,24 +109,24 @@ Partial Public Class frmContainer
         PopulateSubcriptionListFromListBox(lstSubscriptions, CurrentSubscriptionList)
     End Sub
 
-    Private Sub btnUp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnUp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnUp.Click
         'move subscription item up
         MoveListBoxItemUp(lstSubscriptions)
         PopulateSubcriptionListFromListBox(lstSubscriptions, CurrentSubscriptionList)
     End Sub
 
-    Private Sub BtnDown_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub BtnDown_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnDown.Click
         'move subscription item down
         MoveListBoxItemDown(lstSubscriptions)
         PopulateSubcriptionListFromListBox(lstSubscriptions, CurrentSubscriptionList)
     End Sub
 
-    Private Sub txtChannelDescription_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkClickedEventArgs)
+    Private Sub txtChannelDescription_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkClickedEventArgs) Handles txtChannelDescription.LinkClicked
         'Allow clicks on item's URL to open in browser
         ExecuteFile(e.LinkText)
     End Sub
 
-    Private Sub mnuBringToTop_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuBringToTop_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuBringToTop.Click
         'move subscription item to the top
         MoveListBoxItemToTop(lstSubscriptions)
         PopulateSubcriptionListFromListBox(lstSubscriptions, CurrentSubscriptionList)
@@ -135,7 +135,7 @@ Partial Public Class frmContainer
         End If
     End Sub
 
-    Private Sub mnuBringToBottom_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuBringToBottom_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuBringToBottom.Click
         'move subscription item to the bottom
         MoveListBoxItemToBottom(lstSubscriptions)
         PopulateSubcriptionListFromListBox(lstSubscriptions, CurrentSubscriptionList)
@@ -150,11 +150,11 @@ Partial Public Class frmContainer
 
 #Region " Context menu options for subscription item "
 
-    Private Sub mnuCtxAddSubscription_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuCtxAddSubscription_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuCtxAddSubscription.Click
         btnAddSubscription.PerformClick()
     End Sub
 
-    Private Sub mnuEditSubscription_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuEditSubscription_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuEditSubscription.Click
         Dim intSelectedIndex As Integer = lstSubscriptions.SelectedIndex
 
         'show dialog with a textbox, so user can specify new name for subscription
@@ -184,19 +184,19 @@ Partial Public Class frmContainer
         End If
     End Sub
 
-    Private Sub mnuChangeSubscriptionDisplayName_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuChangeSubscriptionDisplayName_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuCtxtEditSubscription.Click
         mnuEditSubscription_Click(sender, e)
     End Sub
 
-    Private Sub mnuDeleteSub_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuDeleteSub_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuDeleteSub.Click
         btnDeleteSubscription.PerformClick()
     End Sub
 
-    Private Sub mnuBrowseForPodcasts_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuBrowseForPodcasts_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuBrowseForPodcasts.Click
         btnBrowseForPodcasts.PerformClick()
     End Sub
 
-    Private Sub lstSubscriptions_DoubleClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub lstSubscriptions_DoubleClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lstSubscriptions.DoubleClick
         If DoubleClickOpensPodcastList Then
             BtnListPodcasts.PerformClick()
         Else
@@ -208,7 +208,7 @@ Partial Public Class frmContainer
 
 #Region " TabControl "
 
-    Private Sub tbctlLists_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub tbctlLists_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tbctlLists.SelectedIndexChanged
         If tbctlLists.SelectedIndex = 0 Then        'subscribed podcasts
             PlayMode = Mode.Podcast
 
@@ -234,7 +234,7 @@ Partial Public Class frmContainer
 
 #Region " Radio stations tab "
 
-    Private Sub btnAddSite_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnAddSite_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAddSite.Click
         Dim dialogAddRadioStation As New frmAddRadioStation
         dialogAddRadioStation.StationList = lstStations
         Dim dlgResult As DialogResult = dialogAddRadioStation.ShowDialog
@@ -249,32 +249,32 @@ Partial Public Class frmContainer
 
     End Sub
 
-    Private Sub lstStations_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub lstStations_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lstStations.SelectedIndexChanged
         If lstStations.SelectedItem IsNot Nothing Then
             'show radio station title at top of form
             Me.Text = lstStations.SelectedItem.ToString
         End If
     End Sub
 
-    Private Sub btnMoveUp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnMoveUp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnMoveUp.Click
         'move radio station item up
         MoveListBoxItemUp(lstStations)
         'sync radiostations objectcollection with Radiostations listbox
         RadioStations.GetItemsFromListbox(lstStations)
     End Sub
 
-    Private Sub btnMoveDown_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnMoveDown_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnMoveDown.Click
         'move radio station item down
         MoveListBoxItemDown(lstStations)
         'sync radiostations objectcollection with Radiostations listbox
         RadioStations.GetItemsFromListbox(lstStations)
     End Sub
 
-    Private Sub lstStations_DoubleClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub lstStations_DoubleClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lstStations.DoubleClick
         btnListenToStation.PerformClick()
     End Sub
 
-    Private Sub BtnDelete_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub BtnDelete_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnDelete.Click
         'make sure we at least one item in the listbox
         If lstStations.Items.Count > 0 Then
             'delete the selected station link
@@ -306,7 +306,7 @@ Partial Public Class frmContainer
 
 #Region " Station context menu "
 
-    Private Sub mnuSortStations_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuSortStations_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuSortStations.Click
         'This technique for sorting is worth noting, because most of the time, having
         'a listbox sorted is completely unnecessary. This one time it's needed (since
         'the list box only reorganizes every time the podcast program is restarted).
@@ -316,7 +316,7 @@ Partial Public Class frmContainer
         RadioStations.GetItemsFromListbox(lstStations)
     End Sub
 
-    Private Sub mnuBringStationToTop_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuBringStationToTop_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuBringStationToTop.Click
         'move radio station item up
         'but only if there's at least one other item
         If lstStations.Items.Count <= 1 Then
@@ -330,7 +330,7 @@ Partial Public Class frmContainer
         RadioStations.GetItemsFromListbox(lstStations)
     End Sub
 
-    Private Sub MenuBringStationToBottom_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub MenuBringStationToBottom_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuBringStationToBottom.Click
         'move radio station item down
         'but only if there's at least one other item
         If lstStations.Items.Count <= 1 Then
@@ -345,26 +345,26 @@ Partial Public Class frmContainer
         RadioStations.GetItemsFromListbox(lstStations)
     End Sub
 
-    Private Sub mnuListenToStation_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuListenToStation_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuListenToStation.Click
         btnDisplayTuner.PerformClick()
     End Sub
 
-    Private Sub mnuDelete_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuDelete_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuDeleteStation.Click
         BtnDelete.PerformClick()
     End Sub
 
-    Private Sub mnuCopyUrl_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuCopyUrl_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuCopyStationUrl.Click
         If lstStations.SelectedItem IsNot Nothing Then
             'Place the url on the clipboard.
             Clipboard.SetDataObject(CType(lstStations.SelectedItem, RadioStation).Url)
         End If
     End Sub
 
-    Private Sub mnuAddStation_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuAddStation_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuAddStation.Click
         btnAddSite.PerformClick()
     End Sub
 
-    Private Sub mnuEditStationListing_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuEditStationListing_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuEditStationListing.Click
         Dim intSelectedIndex As Integer = lstStations.SelectedIndex
 
         'show dialog with a textbox, so user can specify new name for subscription
@@ -397,27 +397,27 @@ Partial Public Class frmContainer
 
 #Region " MainMenu context menu "
 
-    Private Sub mnuMainAddRadioStation_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuMainAddRadioStation_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuMainAddRadioStation.Click
         mnuAddStation.PerformClick()
     End Sub
 
-    Private Sub mnuMainDeleteRadioStation_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuMainDeleteRadioStation_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuMainDeleteRadioStation.Click
         mnuDeleteStation.PerformClick()
     End Sub
 
-    Private Sub mnuMainEditRadioStation_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuMainEditRadioStation_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuMainEditRadioStation.Click
         mnuEditStationListing.PerformClick()
     End Sub
 
-    Private Sub mnuMainListenToStation_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuMainListenToStation_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuMainListenToStation.Click
         btnDisplayTuner.PerformClick()
     End Sub
 
-    Private Sub mnuMainQuit2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuMainQuit2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuMainQuit2.Click
         mnuQuit.PerformClick()
     End Sub
 
-    Private Sub mnuOpenRadioStationList_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuOpenRadioStationList_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuOpenRadioStationList.Click
         Try
             Dim dlgOpenFileDialog As New OpenFileDialog
             With dlgOpenFileDialog
@@ -439,7 +439,7 @@ Partial Public Class frmContainer
         End Try
     End Sub
 
-    Private Sub mnuSaveRadioStationList_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuSaveRadioStationList_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuSaveRadioStationList.Click
         Try
             Dim dlgSaveFileDialog As New SaveFileDialog
             With dlgSaveFileDialog
@@ -458,7 +458,7 @@ Partial Public Class frmContainer
         End Try
     End Sub
 
-    Private Sub btnDeleteAllRadioStations_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnDeleteAllRadioStations_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDeleteAllRadioStations.Click
         Dim strMessage As String = _
         "This operation is not undoable. Do you want to delete all internet radio stations from the list?"
         Dim dlgResult As DialogResult = MessageBox.Show(strMessage, MainForm.Text, MessageBoxButtons.YesNo)
@@ -475,15 +475,15 @@ Partial Public Class frmContainer
         End If
     End Sub
 
-    Private Sub mnuMainListPodcasts_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuMainListPodcasts_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuMainListPodcasts.Click
         BtnListPodcasts.PerformClick()
     End Sub
 
-    Private Sub mnuDisplayRadioStations_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuDisplayRadioStations_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuDisplayRadioStations.Click
         tbctlLists.SelectedTab = tbRadioStations
     End Sub
 
-    Private Sub mnuDisplayPodcastSubscriptions_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuDisplayPodcastSubscriptions_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuDisplayPodcastSubscriptions.Click
         tbctlLists.SelectedTab = tbPodcasts
     End Sub
 
@@ -491,7 +491,7 @@ Partial Public Class frmContainer
 
 #Region " Window menu handlers "
 
-    Private Sub mnuMinimizeMainForm_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuMinimizeMainForm_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuMinimizeMainForm.Click
         mnuMinimizeMainForm.Checked = Not (mnuMinimizeMainForm.Checked)
         If mnuMinimizeMainForm.Checked Then
             mnuMinimizeFloatingRadio.Checked = False
@@ -501,7 +501,7 @@ Partial Public Class frmContainer
         MinimizeContainerForSingleRadio = mnuMinimizeMainForm.Checked
     End Sub
 
-    Private Sub mnuMinimizeFloatingRadio_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuMinimizeFloatingRadio_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuMinimizeFloatingRadio.Click
         mnuMinimizeFloatingRadio.Checked = Not (mnuMinimizeFloatingRadio.Checked)
         If mnuMinimizeFloatingRadio.Checked Then
             mnuMinimizeMainForm.Checked = False
@@ -511,7 +511,7 @@ Partial Public Class frmContainer
         End If
     End Sub
 
-    Private Sub frmContainer_SizeChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub frmContainer_SizeChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.SizeChanged
         'LOGIC FOR MINIMIZING DOWNLOAD FORMS WHEN THIS FORM 'MINIMIZED
         If Me.WindowState = FormWindowState.Maximized _
             Or Me.WindowState = FormWindowState.Normal Then
@@ -551,13 +551,13 @@ Partial Public Class frmContainer
         End If
     End Sub
 
-    Private Sub btnEditStation_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnEditStation_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnEditStation.Click
         mnuEditStationListing.PerformClick()
     End Sub
 
 #Region " Options menu "
 
-    Private Sub mnuDblClickPlaysRadio_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuDblClickPlaysRadio_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuDblClickPlaysRadio.Click
 
         If mnuDblClickPlaysRadio.Checked Then
             mnuDblClickPlaysRadio.Checked = False
@@ -671,7 +671,7 @@ Partial Public Class frmContainer
 
 #Region " Keyboard commands "
 
-    Private Sub frmContainer_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub frmContainer_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles MyBase.KeyUp
         If e.Modifiers = Keys.Alt And e.KeyValue = 122 Then        'ALT-F11
             Dim ItemSize As New Size
             ItemSize.Height = 1
@@ -697,7 +697,7 @@ Partial Public Class frmContainer
 
 #Region " Handle clicks "
 
-    Private Sub btnListenToStation_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnListenToStation_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnListenToStation.Click
         If Me.lstStations.SelectedItem IsNot Nothing Then
             btnDisplayTuner_Click(sender, e)
         End If

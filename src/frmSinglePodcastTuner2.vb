@@ -1,0 +1,15 @@
+' SKELETON: members its callers use, so the build passes; the window itself is still to be written.
+Public Class frmSinglePodcastTuner2
+    Inherits System.Windows.Forms.Form
+
+    Friend FileName As String = ""
+    Friend Podcast As Podcast
+    Friend PodcastFileName As String = ""
+    Friend ChannelName As String = ""
+    Public Sub New(ByVal Fname As String)
+        FileName = Fname
+    End Sub
+    Friend Sub Restart()
+    End Sub
+
+End Class
