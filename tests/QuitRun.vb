@@ -1,0 +1,39 @@
+''' <summary>
+''' The test exe's own start, for StartQuitTests: runs the program's Sub Main, and once the main
+''' window shows, prints what it restored, makes the first run's changes and clicks Quit.
+''' </summary>
+Module QuitRun
+
+    Sub Main(ByVal args As String())
+        Dim tm As New Windows.Forms.Timer
+        tm.Interval = 300
+        AddHandler tm.Tick, Sub()
+                                Dim f As frmContainer = Globals.MainForm
+                                If f Is Nothing OrElse Not f.Visible Then Return
+                                tm.Stop()
+                                Console.WriteLine("forms=" & String.Join(",", Application.OpenForms.Cast(Of Form).Select(Function(o) o.GetType.Name)))
+                                Console.WriteLine("text=" & f.Text)
+                                Console.WriteLine("bounds=" & f.Bounds.ToString)
+                                Console.WriteLine("tab=" & f.tbctlLists.SelectedIndex)
+                                Console.WriteLine("options=" & Globals.MdiRadioDisplay & "," & Globals.DoubleClickOpensPodcastList & "," & Globals.ShowTabs)
+                                Console.WriteLine("subscriptions=" & String.Join(",", f.lstSubscriptions.Items.Cast(Of Subscription).Select(Function(s) s.FeedUrl)))
+                                Console.WriteLine("stations=" & String.Join(",", f.lstStations.Items.Cast(Of RadioStation).Select(Function(s) s.Url)))
+                                If args.Length > 0 AndAlso args(0) = "first" Then
+                                    f.SetBounds(40, 30, 800, 600)
+                                    Dim s As New Subscription
+                                    s.FeedUrl = "http://127.0.0.1:9/feed.xml"
+                                    f.lstSubscriptions.Items.Add(s)
+                                    Dim r As New RadioStation
+                                    r.Url = "http://127.0.0.1:9/stream"
+                                    f.lstStations.Items.Add(r)
+                                    f.mnuDisplayRadioStations.PerformClick()
+                                    f.mnuSingleradio.PerformClick()
+                                    f.mnuDblClickOpensPodcastList.PerformClick()
+                                End If
+                                f.btnQuit.PerformClick()
+                            End Sub
+        tm.Start()
+        Globals.Main()
+    End Sub
+
+End Module
