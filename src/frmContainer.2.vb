@@ -200,7 +200,7 @@ Partial Public Class frmContainer
     Friend  CurrentSubscriptionList As New SubscriptionList
     Friend  Podcasts As frmPodcasts
     Friend  ChannelForDisplay As PodcastChannel
-    Friend  CurrentSubscriptionListFilename As String
+    Friend  CurrentSubscriptionListFilename As String = StartupSubscriptionFileName
     Private ChannelDataReceivedFlag As Boolean
 
     Friend PodcastSiteListForm As frmPodcastDirectoryWebsites

@@ -172,3 +172,19 @@ Module Feeds
                              title, link, description, items)
     End Function
 End Module
+
+''' <summary>Fills Mono's open and save file dialogs.</summary>
+Module FileDialogs
+    ''' <summary>The next open or save file dialog gets filePath as its file name and is confirmed.</summary>
+    Sub WhenFileDialog(ByVal filePath As String)
+        WhenShown(Function(f) f.GetType.Name = "DialogForm" AndAlso AllControls(f).OfType(Of ComboBox).Any,
+                  Sub(f)
+                      AllControls(f).OfType(Of ComboBox).First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = filePath
+                      AllControls(f).OfType(Of Button).First(Function(b) b.Text = "Open" OrElse b.Text = "Save").PerformClick()
+                  End Sub)
+    End Sub
+
+    Private Function AllControls(ByVal c As Control) As IEnumerable(Of Control)
+        Return c.Controls.Cast(Of Control).SelectMany(Function(x) {x}.Concat(AllControls(x)))
+    End Function
+End Module
