@@ -672,7 +672,7 @@ Partial Public Class frmContainer
 #Region " Keyboard commands "
 
     Private Sub frmContainer_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles MyBase.KeyUp
-        If e.Modifiers = Keys.Alt And e.KeyValue = 122 Then        'ALT-F11
+        If e.Modifiers = Keys.Alt And e.KeyCode = 122 Then        'ALT-F11
             Dim ItemSize As New Size
             ItemSize.Height = 1
             ItemSize.Width = 1
@@ -680,7 +680,7 @@ Partial Public Class frmContainer
             tbctlLists.TabPages(0).Text = ""
             tbctlLists.TabPages(1).Text = ""
             ShowTabs = False
-        ElseIf e.Modifiers = Keys.Alt And e.KeyValue = 123 Then        'ALT-F12
+        ElseIf e.Modifiers = Keys.Alt And e.KeyCode = 123 Then        'ALT-F12
             Dim ItemSize As New Size
             ItemSize.Height = 17
             ItemSize.Width = 85

@@ -18,6 +18,7 @@ Module QuitRun
                                 Console.WriteLine("options=" & Globals.MdiRadioDisplay & "," & Globals.DoubleClickOpensPodcastList & "," & Globals.ShowTabs)
                                 Console.WriteLine("subscriptions=" & String.Join(",", f.lstSubscriptions.Items.Cast(Of Subscription).Select(Function(s) s.FeedUrl)))
                                 Console.WriteLine("stations=" & String.Join(",", f.lstStations.Items.Cast(Of RadioStation).Select(Function(s) s.Url)))
+                                Console.WriteLine("sites=" & String.Join(",", Globals.PodcastDirectoryWebsites.List.Cast(Of WebsiteLink).Select(Function(w) w.Url)))
                                 If args.Length > 0 AndAlso args(0) = "first" Then
                                     f.SetBounds(40, 30, 800, 600)
                                     Dim s As New Subscription
@@ -26,6 +27,11 @@ Module QuitRun
                                     Dim r As New RadioStation
                                     r.Url = "http://127.0.0.1:9/stream"
                                     f.lstStations.Items.Add(r)
+                                    f.btnBrowseForPodcasts.PerformClick()
+                                    Dim sites As frmPodcastDirectoryWebsites = f.PodcastSiteListForm
+                                    sites.txtURL.Text = "http://127.0.0.1:9/directory"
+                                    sites.btnAdd.PerformClick()
+                                    GetType(Control).GetMethod("OnKeyUp", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f, {New KeyEventArgs(Keys.Alt Or Keys.F12)})
                                     f.mnuDisplayRadioStations.PerformClick()
                                     f.mnuSingleradio.PerformClick()
                                     f.mnuDblClickOpensPodcastList.PerformClick()

@@ -41,9 +41,10 @@ Public Class StartQuitTests
         Assert.Equal("frmContainer", second("forms"))
         Assert.Equal("{X=40,Y=30,Width=800,Height=600}", second("bounds"))
         Assert.Equal("1", second("tab"))
-        Assert.Equal("False,True,False", second("options"))
+        Assert.Equal("False,True,True", second("options"))
         Assert.Equal("http://127.0.0.1:9/feed.xml", second("subscriptions"))
         Assert.Equal("http://127.0.0.1:9/stream", second("stations"))
+        Assert.Equal("http://127.0.0.1:9/directory", second("sites"))
     End Sub
 
     <Fact>
