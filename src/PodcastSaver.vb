@@ -249,6 +249,10 @@ Public Class PodcastSaver
 
             Me._msg &= ConvertBytes(count) & " downloaded."
 
+            ' The window belongs to this thread: without a message loop here it no longer repaints
+            ' or takes a click once the download ends. The loop ends when the user closes it.
+            If Not Downloading.IsDisposed Then Application.Run(Downloading)
+
         Catch ex2 As System.ObjectDisposedException
             ' This more specific handler must stay ahead of the general Exception handler to
             ' be reached.
