@@ -3,8 +3,6 @@ Public Class PodcastListTests
 
     ''' <summary>Subscribes to url through Add Subscription... and lists its podcasts.</summary>
     Private Shared Function ListPodcasts(ByVal main As frmContainer, ByVal url As String) As frmPodcasts
-        ' As after an earlier session, so that saving the list asks for no file name.
-        main.CurrentSubscriptionListFilename = Globals.StartupSubscriptionFileName
         WhenShown(Of frmSubscription)(Sub(d)
                                           d.txtURL.Text = url
                                           d.btnOK.PerformClick()
