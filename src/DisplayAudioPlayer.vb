@@ -16,6 +16,19 @@ Class DisplayAudioPlayer
     Private ChannelName As String
     Private PodcastFileName As String
 
+    ' A closed player is not reused: the field that points at it is cleared.
+    Private Sub PlayerWindow_Closed(ByVal sender As Object, ByVal e As System.EventArgs) Handles FloatingPodcastTuner.Closed, MdiPodcastTuner.Closed, FloatingSinglePodcastTuner.Closed, MdiSinglePodcastTuner.Closed, NonRadioPodcastPlayWindow.Closed, MdiLocalFiletuner.Closed, FloatingLocalFileTuner.Closed, MdiInternetRadioTuner.Closed, FloatingInternetRadioTuner.Closed
+        If sender Is FloatingPodcastTuner Then FloatingPodcastTuner = Nothing
+        If sender Is MdiPodcastTuner Then MdiPodcastTuner = Nothing
+        If sender Is FloatingSinglePodcastTuner Then FloatingSinglePodcastTuner = Nothing
+        If sender Is MdiSinglePodcastTuner Then MdiSinglePodcastTuner = Nothing
+        If sender Is NonRadioPodcastPlayWindow Then NonRadioPodcastPlayWindow = Nothing
+        If sender Is MdiLocalFiletuner Then MdiLocalFiletuner = Nothing
+        If sender Is FloatingLocalFileTuner Then FloatingLocalFileTuner = Nothing
+        If sender Is MdiInternetRadioTuner Then MdiInternetRadioTuner = Nothing
+        If sender Is FloatingInternetRadioTuner Then FloatingInternetRadioTuner = Nothing
+    End Sub
+
     Friend Sub PlayLocalFile()
         Try
             Dim dlg As New OpenFileDialog

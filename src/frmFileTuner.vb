@@ -1,12 +1,11 @@
-' SKELETON: members its callers use, so the build passes; the window itself is still to be written.
+''' <summary>Plays a podcast file in the main window.</summary>
 Public Class frmFileTuner
-    Inherits System.Windows.Forms.Form
+    Inherits frmPlayer
 
-    Friend FileName As String = ""
     Public Sub New(ByVal Fname As String)
+        MyBase.New()
+        Me.Text = "Podcast File"
         FileName = Fname
-    End Sub
-    Friend Sub Restart()
     End Sub
 
 End Class

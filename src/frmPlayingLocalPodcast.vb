@@ -1,11 +1,17 @@
-' SKELETON: members its callers use, so the build passes; the window itself is still to be written.
+''' <summary>Plays a podcast, local or from its URL, without a radio dial.</summary>
 Public Class frmPlayingLocalPodcast
-    Inherits System.Windows.Forms.Form
+    Inherits frmPlayer
 
-    Friend FileName As String = ""
     Friend DisplayText As String = ""
     Friend IsLocalFile As Boolean
+
+    Protected Overrides Function Caption() As String
+        Return DisplayText
+    End Function
+
     Friend Sub PlayPodcastWithWmp(ByVal filename As String)
+        Me.FileName = filename
+        Restart()
     End Sub
 
 End Class

@@ -1,9 +1,12 @@
-' SKELETON: members its callers use, so the build passes; the window itself is still to be written.
+''' <summary>Plays one internet radio station without a radio dial.</summary>
 Public Class frmPlayingRadioStation
-    Inherits System.Windows.Forms.Form
+    Inherits frmPlayer
 
-    Friend FileName As String = ""
     Friend DisplayText As String = ""
     Friend IsLocalFile As Boolean
+
+    Protected Overrides Function Caption() As String
+        Return DisplayText
+    End Function
 
 End Class

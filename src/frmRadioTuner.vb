@@ -1,8 +1,20 @@
-' SKELETON: members its callers use, so the build passes; the window itself is still to be written.
+''' <summary>The internet radio tuner contained in the main window: a dial over the station list.</summary>
 Public Class frmRadioTuner
-    Inherits System.Windows.Forms.Form
+    Inherits frmPlayer
 
-    Friend Sub Restart()
+    Public Sub New()
+        MyBase.New()
+        Me.Text = "Radio Tuner"
+        ShowDial()
+        DialToSelectedStation()
+    End Sub
+
+    Protected Overrides Sub Tune()
+        PlayStationAt(tbTuner.Value)
+    End Sub
+
+    Friend Overrides Sub Restart()
+        DialToSelectedStation()
     End Sub
 
 End Class

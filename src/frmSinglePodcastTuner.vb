@@ -1,15 +1,19 @@
-' SKELETON: members its callers use, so the build passes; the window itself is still to be written.
+''' <summary>Plays one podcast of a channel in the main window.</summary>
 Public Class frmSinglePodcastTuner
-    Inherits System.Windows.Forms.Form
+    Inherits frmPlayer
 
-    Friend FileName As String = ""
     Friend Podcast As Podcast
     Friend PodcastFileName As String = ""
     Friend ChannelName As String = ""
+
     Public Sub New(ByVal Fname As String)
+        MyBase.New()
+        Me.Text = "Podcast"
         FileName = Fname
     End Sub
-    Friend Sub Restart()
-    End Sub
+
+    Protected Overrides Function Caption() As String
+        Return ChannelName & " - " & PodcastFileName
+    End Function
 
 End Class

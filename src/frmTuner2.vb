@@ -1,9 +1,19 @@
-' SKELETON: members its callers use, so the build passes; the window itself is still to be written.
+''' <summary>The podcast tuner contained in the main window: a dial over the subscription list.</summary>
 Public Class frmTuner2
-    Inherits System.Windows.Forms.Form
+    Inherits frmPlayer
 
-    Friend WithEvents tbTuner As New TrackBar
-    Friend Sub Restart()
+    Public Sub New()
+        MyBase.New()
+        Me.Text = "Podcast Tuner"
+        ShowDial()
+    End Sub
+
+    Protected Overrides Sub Tune()
+        PlaySubscription(tbTuner.Value)
+    End Sub
+
+    Friend Overrides Sub Restart()
+        DialToSelectedSubscription()
     End Sub
 
 End Class
