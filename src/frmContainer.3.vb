@@ -346,7 +346,7 @@ Partial Public Class frmContainer
     End Sub
 
     Private Sub mnuListenToStation_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuListenToStation.Click
-        btnDisplayTuner.PerformClick()
+        btnDisplayTuner_Click(sender, e)     '-- the button is on the podcast tab, hidden here: PerformClick would do nothing
     End Sub
 
     Private Sub mnuDelete_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuDeleteStation.Click
@@ -410,7 +410,7 @@ Partial Public Class frmContainer
     End Sub
 
     Private Sub mnuMainListenToStation_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuMainListenToStation.Click
-        btnDisplayTuner.PerformClick()
+        btnDisplayTuner_Click(sender, e)     '-- the button is on the podcast tab, hidden here: PerformClick would do nothing
     End Sub
 
     Private Sub mnuMainQuit2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuMainQuit2.Click
