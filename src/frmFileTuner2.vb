@@ -1,11 +1,9 @@
 ''' <summary>Plays a podcast file in a floating window.</summary>
 Public Class frmFileTuner2
-    Inherits frmPlayer
+    Inherits frmFileTuner
 
     Public Sub New(ByVal Fname As String)
-        MyBase.New()
-        Me.Text = "Podcast File"
-        FileName = Fname
+        MyBase.New(Fname)
     End Sub
 
     Friend Sub PlayStation(ByVal Fname As String)
@@ -14,13 +12,7 @@ Public Class frmFileTuner2
     End Sub
 
     Protected Overrides Sub KeepFloatingState(ByVal open As Boolean)
-        FloatingFileRadioOpen = open
-        If open Then
-            Me.Location = New Point(FileTunerX, FileTunerY)
-        Else
-            FileTunerX = Me.Left
-            FileTunerY = Me.Top
-        End If
+        KeepFloatingState(open, FloatingFileRadioOpen, FileTunerX, FileTunerY)
     End Sub
 
 End Class

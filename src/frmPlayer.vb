@@ -60,6 +60,16 @@ Public Class frmPlayer
     Protected Overridable Sub KeepFloatingState(ByVal open As Boolean)
     End Sub
 
+    Protected Sub KeepFloatingState(ByVal open As Boolean, ByRef openFlag As Boolean, ByRef x As Integer, ByRef y As Integer)
+        openFlag = open
+        If open Then
+            Me.Location = New Point(x, y)
+        Else
+            x = Me.Left
+            y = Me.Top
+        End If
+    End Sub
+
     Protected Sub PlayUrl(ByVal url As String, ByVal text As String)
         lblPlaying.Text = text
         Player.SetVolume(PlayerVolume)

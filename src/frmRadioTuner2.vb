@@ -1,30 +1,13 @@
 ''' <summary>The floating internet radio tuner: a dial over the station list.</summary>
 Public Class frmRadioTuner2
-    Inherits frmPlayer
-
-    Public Sub New()
-        MyBase.New()
-        Me.Text = "Radio Tuner"
-        ShowDial()
-        DialToSelectedStation()
-    End Sub
-
-    Protected Overrides Sub Tune()
-        PlayStationAt(tbTuner.Value)
-    End Sub
+    Inherits frmRadioTuner
 
     Friend Sub PlayStation(ByVal index As Integer)
         SetDial(MainForm.lstStations.Items.Count, index)
     End Sub
 
     Protected Overrides Sub KeepFloatingState(ByVal open As Boolean)
-        FloatingRadioOpen = open
-        If open Then
-            Me.Location = New Point(RadioTunerX, RadioTunerY)
-        Else
-            RadioTunerX = Me.Left
-            RadioTunerY = Me.Top
-        End If
+        KeepFloatingState(open, FloatingRadioOpen, RadioTunerX, RadioTunerY)
     End Sub
 
 End Class
