@@ -1,12 +1,5 @@
-''' <summary>Plays one internet radio station without a radio dial.</summary>
+''' <summary>Plays one internet radio station without a radio dial, as the podcast playing window does.</summary>
 Public Class frmPlayingRadioStation
-    Inherits frmPlayer
-
-    Friend DisplayText As String = ""
-    Friend IsLocalFile As Boolean
-
-    Protected Overrides Function Caption() As String
-        Return DisplayText
-    End Function
+    Inherits frmPlayingLocalPodcast
 
 End Class
