@@ -312,7 +312,7 @@ Imports System.Diagnostics
 
     Private Sub ExecuteFile(ByVal filepath As String)
         If filepath.Trim.Length > 0 Then
-            System.Diagnostics.Process.Start(filepath)
+            mdlUsefulFunctions.ExecuteFile(filepath)
         End If
     End Sub
 

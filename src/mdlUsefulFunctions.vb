@@ -36,10 +36,14 @@ Module mdlUsefulFunctions
         Return File.Exists(filepath)
     End Function
 
-    ''' <summary>Opens a file or a web address with the system's handler.</summary>
+    ''' <summary>Opens a file or a web address with the system's handler: xdg-open on Unix, where Mono's shell execute does not run it.</summary>
     Friend Sub ExecuteFile(ByVal filepath As String)
         If filepath.Trim.Length > 0 Then
-            Process.Start(filepath)
+            If Environment.OSVersion.Platform = PlatformID.Unix Then
+                Process.Start(New ProcessStartInfo("xdg-open", ControlChars.Quote & filepath & ControlChars.Quote) With {.UseShellExecute = False})
+            Else
+                Process.Start(filepath)
+            End If
         End If
     End Sub
 
