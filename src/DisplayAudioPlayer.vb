@@ -61,9 +61,9 @@ Class DisplayAudioPlayer
             End If
             DisplayMultiDocumentLocalFileTuner(Fname)
         Else
-            ' Unlike the docked branch and the other floating players, the other windows are
-            ' closed here whatever PermitMultipleAudioWindows says.
-            CloseAllButFloatingLocalFilePlayerWindow()
+            If PermitMultipleAudioWindows = False Then
+                CloseAllButFloatingLocalFilePlayerWindow()
+            End If
             DisplayFloatingLocalFileTuner(Fname)
         End If
     End Sub
@@ -118,8 +118,8 @@ Class DisplayAudioPlayer
                 NonRadioPodcastPlayWindow = New frmPlayingLocalPodcast
                 NonRadioPodcastPlayWindow.MdiParent = MainForm
             Else
-                ' On reuse, playback of the new file starts before the caption and properties
-                ' below are updated. A new window gets them before its first Show.
+                ' On reuse, the new file plays here with its text; a new window plays on its first Show.
+                NonRadioPodcastPlayWindow.DisplayText = DisplayText
                 NonRadioPodcastPlayWindow.PlayPodcastWithWmp(filename)
             End If
             NonRadioPodcastPlayWindow.Text = filename

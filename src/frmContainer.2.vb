@@ -179,6 +179,10 @@ Partial Public Class frmContainer
             AudioPlayerDisplay.FloatingInternetRadioTuner.Close()
             AudioPlayerDisplay.FloatingInternetRadioTuner = Nothing
         End If
+        If Not AudioPlayerDisplay.FloatingSinglePodcastTuner Is Nothing Then
+            AudioPlayerDisplay.FloatingSinglePodcastTuner.Close()
+            AudioPlayerDisplay.FloatingSinglePodcastTuner = Nothing
+        End If
         Try
             RadioStations.Clear()
             RadioStations.GetItemsFromListbox(lstStations)
@@ -405,6 +409,7 @@ Partial Public Class frmContainer
                 lstSubscriptions.Items.Insert(0, newSubscription)
                 PopulateSubcriptionListFromListBox(Me.lstSubscriptions, Me.CurrentSubscriptionList)
                 index = lstSubscriptions.FindString(newSubscription.ToString)
+                lstSubscriptions.SelectedIndex = -1
                 lstSubscriptions.SelectedIndex = index
                 Dim ret As Integer = CurrentSubscriptionList.Save(CurrentSubscriptionListFilename)
             Else
@@ -429,6 +434,7 @@ Partial Public Class frmContainer
             CurrentSubscriptionList.Clear()
             txtChannelDescription.Text = ""
             Dim ret As Integer = CurrentSubscriptionList.Save(CurrentSubscriptionListFilename)
+            UpdateSubscriptionCount()
         End If
     End Sub
     Private Sub btnBrowseForPodcasts_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnBrowseForPodcasts.Click

@@ -18,6 +18,7 @@ Module QuitRun
                                 Console.WriteLine("options=" & Globals.MdiRadioDisplay & "," & Globals.DoubleClickOpensPodcastList & "," & Globals.ShowTabs)
                                 Console.WriteLine("subscriptions=" & String.Join(",", f.lstSubscriptions.Items.Cast(Of Subscription).Select(Function(s) s.FeedUrl)))
                                 Console.WriteLine("stations=" & String.Join(",", f.lstStations.Items.Cast(Of RadioStation).Select(Function(s) s.Url)))
+                                Console.WriteLine("single=" & Globals.SinglePodcastTunerX & "," & Globals.SinglePodcastTunerY)
                                 Console.WriteLine("sites=" & String.Join(",", Globals.PodcastDirectoryWebsites.List.Cast(Of WebsiteLink).Select(Function(w) w.Url)))
                                 If args.Length > 0 AndAlso args(0) = "first" Then
                                     f.SetBounds(40, 30, 800, 600)
@@ -34,6 +35,8 @@ Module QuitRun
                                     GetType(Control).GetMethod("OnKeyUp", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f, {New KeyEventArgs(Keys.Alt Or Keys.F12)})
                                     f.mnuDisplayRadioStations.PerformClick()
                                     f.mnuSingleradio.PerformClick()
+                                    frmContainer.AudioPlayerDisplay.PlaySinglePodcastWithRadio("http://127.0.0.1:9/p.mp3", New Podcast, "Channel", "p.mp3")
+                                    frmContainer.AudioPlayerDisplay.FloatingSinglePodcastTuner.Location = New Drawing.Point(50, 60)
                                     f.mnuDblClickOpensPodcastList.PerformClick()
                                 End If
                                 f.btnQuit.PerformClick()

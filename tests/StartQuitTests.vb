@@ -45,6 +45,7 @@ Public Class StartQuitTests
         Assert.Equal("http://127.0.0.1:9/feed.xml", second("subscriptions"))
         Assert.Equal("http://127.0.0.1:9/stream", second("stations"))
         Assert.Equal("http://127.0.0.1:9/directory", second("sites"))
+        Assert.Equal("50,60", second("single"))
     End Sub
 
     <Fact>

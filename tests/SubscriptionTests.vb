@@ -38,6 +38,7 @@ Public Class SubscriptionTests
         Assert.Equal("Channel B,Channel A", Titles())
         Assert.Equal("Channel B,Channel A", Saved())
         Assert.Equal("2", Main.lblSubscriptionsCount.Text)
+        Assert.Equal("Channel B", Main.Text)
         Assert.Equal("news", CType(Main.lstSubscriptions.Items(1), Subscription).Comment)
     End Sub
 
@@ -102,6 +103,7 @@ Public Class SubscriptionTests
         Assert.Equal(2, Main.lstSubscriptions.Items.Count)
         AnswerMessageBox(DialogResult.Yes, Sub() Main.btnClearList.PerformClick())
         Assert.Equal(0, Main.lstSubscriptions.Items.Count)
+        Assert.Equal("0", Main.lblSubscriptionsCount.Text)
         Assert.Equal("", Saved())
     End Sub
 
@@ -133,13 +135,38 @@ Public Class SubscriptionTests
     End Sub
 
     <Fact>
-    Public Sub VisitWebsiteSaysSoWhenTheLinkIsNotKnown()
+    Public Sub VisitWebsiteOpensTheChannelLinkOrSaysSoWhenItIsNotKnown()
         Dim s As New Subscription
         s.FeedUrl = "http://127.0.0.1:9/none.xml"
         Main.lstSubscriptions.Items.Add(s)
         Main.lstSubscriptions.SelectedIndex = 0
         Dim said As String = AnswerMessageBox(DialogResult.OK, Sub() Main.btnVisitWebsite.PerformClick())
         Assert.Equal("The URL for this feed has not been downloaded yet.", said)
+
+        ' A channel with a link: a logging xdg-open first on the PATH gets it.
+        Dim bin As String = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "solranix-bin-" & Guid.NewGuid().ToString("N"))).FullName
+        Dim log As String = Path.Combine(bin, "opened.log")
+        File.WriteAllText(Path.Combine(bin, "xdg-open"), "#!/bin/sh" & vbLf & "echo ""$1"" >> '" & log & "'" & vbLf)
+        Diagnostics.Process.Start("chmod", "+x " & Path.Combine(bin, "xdg-open")).WaitForExit()
+        Dim oldPath As String = Environment.GetEnvironmentVariable("PATH")
+        Environment.SetEnvironmentVariable("PATH", bin & Path.PathSeparator & oldPath)
+        Try
+            AddSubscription(Feed("A"))
+            ' No box may show; any that does is counted and closed.
+            Dim boxes As Integer = 0
+            Dim closer As Windows.Forms.Timer = Nothing
+            closer = WhenShown(Function(f) f.GetType.Name = "MessageBoxForm", Sub(f)
+                                                                                  boxes += 1
+                                                                                  f.DialogResult = DialogResult.OK
+                                                                                  closer.Start()
+                                                                              End Sub)
+            Main.btnVisitWebsite.PerformClick()
+            closer.Stop()
+            Assert.Equal(0, boxes)
+            Assert.True(WaitFor(Function() File.Exists(log) AndAlso File.ReadAllText(log) = "http://127.0.0.1:9/A" & vbLf))
+        Finally
+            Environment.SetEnvironmentVariable("PATH", oldPath)
+        End Try
     End Sub
 
     <Fact>

@@ -148,10 +148,17 @@ Public Class TunerTests
         Assert.True(t.IsDisposed)
         Assert.True(Globals.FloatingFileRadioOpen)
         Assert.Equal(one, Url(f))
+        main.mnuPermitMultipleAudioWindows.PerformClick()
+        AddStation(main, "One", "http://127.0.0.1:9/one")
+        main.lstStations.SelectedIndex = 0
+        main.mnuDisplayRadioStations.PerformClick()
+        main.mnuListenToStation.PerformClick()
+        main.mnuDisplayPodcastSubscriptions.PerformClick()
         WhenFileDialog(two)
         main.btnPlayPodcastFile.PerformClick()
         Assert.Same(f, Players(Of frmFileTuner2).Single)
         Assert.Equal(two, Url(f))
+        Assert.True(Playing(Players(Of frmRadioTuner2).Single))
     End Sub
 
     <Fact>
@@ -190,6 +197,7 @@ Public Class TunerTests
             list.btnPlay.PerformClick()
             Assert.Same(p, Players(Of frmPlayingLocalPodcast).Single)
             Assert.Equal(srv.Root & "p2.mp3", Url(p))
+            Assert.Equal("About " & srv.Root & "p2.mp3", p.lblPlaying.Text)
         End Using
     End Sub
 
