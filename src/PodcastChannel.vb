@@ -311,9 +311,7 @@ Imports System.Diagnostics
     End Sub
 
     Private Sub ExecuteFile(ByVal filepath As String)
-        If filepath.Trim.Length > 0 Then
-            mdlUsefulFunctions.ExecuteFile(filepath)
-        End If
+        mdlUsefulFunctions.ExecuteFile(filepath)
     End Sub
 
     ''' <summary>
