@@ -28,7 +28,7 @@ Public Class AudioFilePlayer_NonThreaded
     Private WithEvents wmp As WMPLib.WindowsMediaPlayer
 
     Private _soundfile As String = ""
-    Private Sub Player_PlayStateChange(ByVal NewState As Integer)
+    Private Sub Player_PlayStateChange(ByVal NewState As Integer) Handles wmp.PlayStateChange
         RaiseEvent PlaystateChanged(wmp.playState)
         ' State 8 is the one this class reports as MediaEnded. It is raised after PlaystateChanged
         ' for the same change.
@@ -91,7 +91,10 @@ Public Class AudioFilePlayer_NonThreaded
     End Function
 
     Public Function DurationString() As String
-        Return wmp.currentMedia.durationString
+        If Not wmp.currentMedia Is Nothing Then
+            Return wmp.currentMedia.durationString
+        End If
+        Return ""
     End Function
 
     Public Function DownloadProgress() As Integer

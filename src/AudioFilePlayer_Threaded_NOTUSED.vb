@@ -37,7 +37,7 @@ Public Class AudioFilePlayer_Threaded_NOTUSED 'This is not actually used in the 
     ''' Unlike the non-threaded player, this one never raises MediaEnded; it only forwards the new
     ''' state.
     ''' </summary>
-    Private Sub Player_PlayStateChange(ByVal NewState As Integer)
+    Private Sub Player_PlayStateChange(ByVal NewState As Integer) Handles wmp.PlayStateChange
         RaiseEvent PlaystateChanged(wmp.playState)
     End Sub
     Property FileName() As String
@@ -91,7 +91,10 @@ Public Class AudioFilePlayer_Threaded_NOTUSED 'This is not actually used in the 
     End Function
 
     Public Function DurationString() As String
-        Return wmp.currentMedia.durationString
+        If Not wmp.currentMedia Is Nothing Then
+            Return wmp.currentMedia.durationString
+        End If
+        Return ""
     End Function
 
     Public Function DownloadProgress() As Integer

@@ -35,8 +35,8 @@ Class DisplayAudioPlayer
             dlg.Filter = "MP3 files; WMA files (*.mp3;*.wma)|*.mp3;*.wma|MP3 files (*.mp3)|*.mp3|Windows Media files (*.wma)|*.wma|all files (*.*)|*.*"
             ' The dialog returns OK only for a file that exists.
             dlg.CheckFileExists = 1
-            ' Any exception from the dialog or from starting playback is swallowed here. Only a
-            ' failure while building the dialog reaches the outer message box.
+            ' An exception from the dialog or from starting playback goes on to the message box
+            ' below.
             Try
                 Dim dr As DialogResult = DialogResult.None
                 dr = dlg.ShowDialog
@@ -44,7 +44,7 @@ Class DisplayAudioPlayer
                     PlayLocalFileWithRadio(dlg.FileName)
                 End If
             Catch ex As Exception
-                'Do nothing
+                Throw
             End Try
         Catch ex As Exception
             MessageBox.Show("Error in 'btnPlayPodcastFile':" & Chr(13) & Chr(10) & Chr(13) & Chr(10) & ex.ToString)
@@ -123,7 +123,7 @@ Class DisplayAudioPlayer
                 NonRadioPodcastPlayWindow.PlayPodcastWithWmp(filename)
             End If
             NonRadioPodcastPlayWindow.Text = filename
-            NonRadioPodcastPlayWindow.IsLocalFile = False
+            NonRadioPodcastPlayWindow.IsLocalFile = islocalfile
             NonRadioPodcastPlayWindow.FileName = filename
             NonRadioPodcastPlayWindow.DisplayText = DisplayText
             NonRadioPodcastPlayWindow.Show()
@@ -182,6 +182,7 @@ Class DisplayAudioPlayer
         If FloatingSinglePodcastRadioOpen = False Then
             FloatingSinglePodcastTuner = New frmSinglePodcastTuner2(Fname)
             FloatingSinglePodcastTuner.TopMost = True
+            FloatingSinglePodcastTuner.Podcast = Podcast
             FloatingSinglePodcastTuner.PodcastFileName = PodcastFileName
             FloatingSinglePodcastTuner.ChannelName = ChannelName
             FloatingSinglePodcastTuner.Show()
@@ -193,6 +194,7 @@ Class DisplayAudioPlayer
                 FloatingSinglePodcastTuner.WindowState = FormWindowState.Normal
                 ' The properties are set before Restart so the restart uses the new episode.
                 FloatingSinglePodcastTuner.FileName = Fname
+                FloatingSinglePodcastTuner.Podcast = Podcast
                 FloatingSinglePodcastTuner.PodcastFileName = PodcastFileName
                 FloatingSinglePodcastTuner.ChannelName = ChannelName
                 FloatingSinglePodcastTuner.Restart()
@@ -200,10 +202,6 @@ Class DisplayAudioPlayer
                 FloatingSinglePodcastTuner.Activate()
             End If
         End If
-        ' This runs in both branches, after Show and Restart, so the floating single-podcast tuner
-        ' gets its Podcast later than its other fields. If the open flag is set but the field is
-        ' Nothing, the exception here goes to the message box in PlaySinglePodcastWithRadio.
-        FloatingSinglePodcastTuner.Podcast = Podcast
     End Sub
 
     Friend Sub PlayPodcastChannelWithRadio()

@@ -74,7 +74,7 @@
         End Try
     End Function
 
-    Function Load(Optional ByVal filename As String = "") As PlayList
+    Function Load(Optional ByVal filename As String = "") As PlayList_OLD
         Try
             If filename = "" Then
                 filename = Globals.StartupPlaylistFileName
@@ -82,7 +82,7 @@
             Dim fi As New IO.FileInfo(filename)
             ' A missing file gives Nothing rather than an error, so callers must check for it.
             If fi.Exists Then
-                Return DirectCast(HH_ObjectFileHandler.loadSoapData(filename), PlayList)
+                Return DirectCast(HH_ObjectFileHandler.loadSoapData(filename), PlayList_OLD)
             Else
                 Return Nothing
             End If

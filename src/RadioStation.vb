@@ -60,7 +60,7 @@
             Dim sp As frmPlayingRadioStation = New frmPlayingRadioStation
             sp.MdiParent = Globals.MainForm
             sp.Text = Me._title
-            sp.IsLocalFile = True
+            sp.IsLocalFile = islocalfile
 
             sp.FileName = filename
             sp.DisplayText = DisplayText

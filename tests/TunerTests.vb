@@ -48,8 +48,11 @@ Public Class TunerTests
 
             t.tbVolume.Value = 80
             Assert.Equal(80, Globals.PlayerVolume)
+            Dim states As New List(Of WMPLib.WMPPlayState)
+            AddHandler t.Player.PlaystateChanged, Sub(s) states.Add(s)
             t.btnStop.PerformClick()
             Assert.False(Playing(t))
+            Assert.Equal({WMPLib.WMPPlayState.wmppsStopped}, states.ToArray)
             t.btnPlay.PerformClick()
             Assert.Equal(80, t.Player.WindowsMediaPlayerControl.settings.volume)
 

@@ -1,7 +1,7 @@
 ' Stand-in for the Windows Media Player interop (WMPLib), which these machines do not have.
 ' It plays nothing: it keeps the state it is given and reports each play, pause and stop with
-' its URL on standard error, so a run shows what would be heard. Only the members that the
-' program calls are here.
+' its URL on standard error, so a run shows what would be heard, and raises PlayStateChange
+' when its state changes. Only the members that the program uses are here.
 
 Public Enum WMPPlayState
     wmppsUndefined = 0
@@ -19,6 +19,7 @@ Public Interface WindowsMediaPlayer
     ReadOnly Property network As WMPNetwork
     ReadOnly Property playState As WMPPlayState
     Sub close()
+    Event PlayStateChange(ByVal NewState As Integer)
 End Interface
 
 Public Class WindowsMediaPlayerClass
@@ -29,7 +30,19 @@ Public Class WindowsMediaPlayerClass
     Private ReadOnly _controls As New WMPControls(Me)
     Private ReadOnly _settings As New WMPSettings
     Private ReadOnly _network As New WMPNetwork(Me)
-    Friend State As WMPPlayState = WMPPlayState.wmppsUndefined
+    Private _state As WMPPlayState = WMPPlayState.wmppsUndefined
+
+    Public Event PlayStateChange(ByVal NewState As Integer) Implements WindowsMediaPlayer.PlayStateChange
+
+    Friend Property State As WMPPlayState
+        Get
+            Return _state
+        End Get
+        Set(ByVal value As WMPPlayState)
+            _state = value
+            RaiseEvent PlayStateChange(value)
+        End Set
+    End Property
 
     Public Property URL As String Implements WindowsMediaPlayer.URL
         Get
