@@ -50,13 +50,14 @@ Friend Class HTMLPageRetriever
             ' Sets the request timeout in milliseconds. If reach this time request will be aborted, and an error will be generated
             req.Timeout = TimeoutSeconds * 1000
 
-            ' Errors from GetResponse are dropped here, which leaves resp as Nothing and ends the
-            ' method without a value. The WebException handler below only covers the other steps.
+            ' A network error from GetResponse goes on to the WebException handler below. Other
+            ' errors are dropped here, which leaves resp as Nothing and ends the method without a
+            ' value.
             Try
                 ' Response the resource indicated by the URL
                 resp = req.GetResponse()
             Catch e As Exception
-
+                If TypeOf e Is System.Net.WebException Then Throw
             End Try
             ' If the response is Nothing then something was wrong. So it's not necessary to open the stream
             If Not resp Is Nothing Then
@@ -72,11 +73,6 @@ Friend Class HTMLPageRetriever
                 ' Stream reading
                 sourceStr = stread.ReadToEnd
 
-                ' Closes the stream
-                If Not resp Is Nothing Then
-                    resp.Close()
-                End If
-
                 Return sourceStr
             End If
         Catch expError As System.Net.WebException
@@ -86,6 +82,11 @@ Friend Class HTMLPageRetriever
             errstr = errstr & "Unable to connect to website at URL: " & vbCrLf & URL & vbCrLf & vbCrLf
             errstr = errstr & expError.Message
             MessageBox.Show(errstr, "Network Error", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+        Finally
+            ' Closes the stream
+            If Not resp Is Nothing Then
+                resp.Close()
+            End If
         End Try
     End Function
     ''' <summary>

@@ -178,8 +178,9 @@ Imports System.Diagnostics
 
     ''' <summary>
     ''' Each value comes from the first matching element anywhere in the document. InnerXml keeps
-    ''' markup and entity escapes as written in the feed. A missing element leaves the old value in
-    ''' place, and an error partway through keeps the fields already set.
+    ''' markup and entity escapes as written in the feed. The link alone is read as text, so an
+    ''' escaped ampersand in its query string opens as &amp;. A missing element leaves the old value
+    ''' in place, and an error partway through keeps the fields already set.
     ''' </summary>
     Public Sub GetRssChannelData(ByVal xmlDoc As Xml.XmlDocument)
         Try
@@ -205,7 +206,7 @@ Imports System.Diagnostics
             x = "//channel/link"
             xnodeItem = xmlDoc.SelectSingleNode(x)
             If Not xnodeItem Is Nothing Then
-                ChannelLink = xnodeItem.InnerXml
+                ChannelLink = xnodeItem.InnerText
             End If
 
             x = "//channel/generator"
@@ -547,12 +548,14 @@ End Class
     ''' Downloads synchronously on the calling thread, in 1 KB reads.
     ''' </summary>
     Public Sub Download(ByVal filePath As String)
+        Dim instream As System.IO.Stream = Nothing
+        Dim outstream As System.IO.Stream = Nothing
         Try
             Dim req As System.Net.WebRequest
             req = System.Net.WebRequest.Create(Url)
             Dim resp As System.Net.WebResponse = req.GetResponse()
-            Dim instream As System.IO.Stream = resp.GetResponseStream()
-            Dim outstream As System.IO.Stream = System.IO.File.Create(filePath)
+            instream = resp.GetResponseStream()
+            outstream = System.IO.File.Create(filePath)
 
             Dim inbuf(1023) As Byte
             Dim bytesread As Integer
@@ -585,7 +588,9 @@ End Class
             MessageBox.Show(p & "Total bytes downloaded=" & CStr(totalbytesread), "File download", MessageBoxButtons.OK, MessageBoxIcon.Information)
         Catch ex As Exception
             MessageBox.Show("Error in Download Podcast: " & vbCrLf & vbCrLf & ex.ToString)
-
+        Finally
+            If Not instream Is Nothing Then instream.Close()
+            If Not outstream Is Nothing Then outstream.Close()
         End Try
     End Sub
 

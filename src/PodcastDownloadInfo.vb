@@ -3,9 +3,10 @@ Public Class PodcastDownloadInfo
 
     ''' <summary>
     ''' Shared, so it is not serialized with an instance. Every constructor increments this one
-    ''' counter, and ID returns its current value.
+    ''' counter and keeps its new value as the instance's ID.
     ''' </summary>
     Private Shared _id As Long
+    Private _instanceid As Long
     Public DownloadStartTime As DateTime
     Public DownloadEndTime As DateTime
     Public QueueForImmediateDownload As Boolean = False
@@ -17,11 +18,12 @@ Public Class PodcastDownloadInfo
 
     Public Sub New(ByVal p As Podcast)
         Me._id += 1
+        _instanceid = _id
     End Sub
 
     Public ReadOnly Property ID() As Long
         Get
-            Return _id
+            Return _instanceid
         End Get
     End Property
 

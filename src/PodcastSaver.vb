@@ -65,6 +65,8 @@ Public Class PodcastSaver
 
 
     Public Sub DownloadQuietly()
+        Dim sr As System.IO.Stream = Nothing
+        Dim f As System.IO.Stream = Nothing
         Try
             Dim Buffer() As Byte
             Dim BytesRead%
@@ -79,10 +81,10 @@ Public Class PodcastSaver
             End If
             Dim wr As System.Net.WebRequest = System.Net.WebRequest.Create(Me.Podcast.Url)
             Dim tmpResp As System.Net.WebResponse = wr.GetResponse
-            Dim sr As System.IO.Stream = tmpResp.GetResponseStream
+            sr = tmpResp.GetResponseStream
             Dim Fil As New System.IO.FileInfo(FilePath)
             If Fil.Exists Then Fil.Delete()
-            Dim f As System.IO.Stream = System.IO.File.Create(FilePath)
+            f = System.IO.File.Create(FilePath)
             Buffer = New Byte(1023) {}
             count = 0
             PercentDone = -1
@@ -117,22 +119,27 @@ Public Class PodcastSaver
             Me._msg = ""
 
         Catch ex As Exception
+            MessageBox.Show("Error in Download Podcast: " & vbCrLf & vbCrLf & ex.ToString)
+        Finally
+            If Not sr Is Nothing Then sr.Close()
+            If Not f Is Nothing Then f.Close()
         End Try
     End Sub
 
 
     Public Sub Download()
+        Dim sr As System.IO.Stream = Nothing
+        Dim f As System.IO.Stream = Nothing
         Try
             ' Cleared at the start so a stop left from an earlier run does not end this one at
             ' its first check.
             StopSaving = False
 
             Downloading = New frmDownloading
-            Counter += 1
-            Downloading.Tag = Counter
-            ' Collection keys are strings, so Counter is converted. Add throws if the key is
+            Downloading.Tag = Threading.Interlocked.Increment(Counter)
+            ' Collection keys are strings, so the Tag is converted. Add throws if the key is
             ' already present.
-            Globals.MainForm.DownloadFormsCollection.Add(Downloading, Counter)
+            Globals.MainForm.DownloadFormsCollection.Add(Downloading, Downloading.Tag)
 
             Downloading.TopMost = True
             Downloading.lblPercent.Visible = True
@@ -162,11 +169,11 @@ Public Class PodcastSaver
             'that as a stream
             Dim wr As System.Net.WebRequest = System.Net.WebRequest.Create(Me.Podcast.Url)
             Dim tmpResp As System.Net.WebResponse = wr.GetResponse
-            Dim sr As System.IO.Stream = tmpResp.GetResponseStream
+            sr = tmpResp.GetResponseStream
 
             'We need a file stream to save the 
             'download to
-            Dim f As System.IO.Stream = System.IO.File.Create(FilePath)
+            f = System.IO.File.Create(FilePath)
 
             'This chunk of code initializes the 
             'buffer, counts, etc.
@@ -185,8 +192,7 @@ Public Class PodcastSaver
                 Application.DoEvents()
                 If StopSaving Then Exit Do 'If StopSaving is true, the user has clicked the "Cancel Downloading" button on the frmDownloading form.
 
-                ' A failed read or write shows a message and the loop goes on. The loop test
-                ' then uses the last successful BytesRead, which is 0 if the first read fails.
+                ' A failed read or write shows a message and ends the loop.
                 Try
                     BytesRead = sr.Read(Buffer, 0, Buffer.Length)
                     f.Write(Buffer, 0, BytesRead)
@@ -196,6 +202,7 @@ Public Class PodcastSaver
                     Downloading.lblBytesDownloaded.Refresh()
                 Catch ex As Exception
                     MessageBox.Show("Error reading stream in Download Podcast: " & vbCrLf & vbCrLf & ex.ToString)
+                    BytesRead = 0
                 End Try
 
                 If TotalLength > 0 Then
@@ -249,16 +256,18 @@ Public Class PodcastSaver
 
             Me._msg &= ConvertBytes(count) & " downloaded."
 
-            ' The window belongs to this thread: without a message loop here it no longer repaints
-            ' or takes a click once the download ends. The loop ends when the user closes it.
-            If Not Downloading.IsDisposed Then Application.Run(Downloading)
-
         Catch ex2 As System.ObjectDisposedException
             ' This more specific handler must stay ahead of the general Exception handler to
             ' be reached.
             MessageBox.Show("Object Disposing Error in Download Podcast: " & vbCrLf & vbCrLf & ex2.ToString)
         Catch ex As Exception
             MessageBox.Show("Error in Download Podcast: " & vbCrLf & vbCrLf & ex.ToString)
+        Finally
+            If Not sr Is Nothing Then sr.Close()
+            If Not f Is Nothing Then f.Close()
+            ' The window belongs to this thread: without a message loop here it no longer repaints
+            ' or takes a click once the download ends or fails. The loop ends when the user closes it.
+            If Not Downloading Is Nothing AndAlso Not Downloading.IsDisposed Then Application.Run(Downloading)
         End Try
     End Sub
 
@@ -267,6 +276,8 @@ Public Class PodcastSaver
     ''' Updates no form. The elapsed time stays in DownloadTime for the caller.
     ''' </summary>
     Public Sub DownloadCalledFromForm()
+        Dim sr As System.IO.Stream = Nothing
+        Dim f As System.IO.Stream = Nothing
         Try
             'Lets start the download by 
             'getting the web response from
@@ -274,11 +285,11 @@ Public Class PodcastSaver
             'that as a stream
             Dim wr As System.Net.WebRequest = System.Net.WebRequest.Create(Me.Podcast.Url)
             Dim tmpResp As System.Net.WebResponse = wr.GetResponse
-            Dim sr As System.IO.Stream = tmpResp.GetResponseStream
+            sr = tmpResp.GetResponseStream
 
             'We need a file stream to save the 
             'download to
-            Dim f As System.IO.Stream = System.IO.File.Create(FilePath)
+            f = System.IO.File.Create(FilePath)
 
             'This chunk of code initializes the 
             'buffer, counts, etc.
@@ -332,6 +343,9 @@ Public Class PodcastSaver
 
         Catch ex As Exception
             MessageBox.Show("Error in Download Podcast: " & vbCrLf & vbCrLf & ex.ToString)
+        Finally
+            If Not sr Is Nothing Then sr.Close()
+            If Not f Is Nothing Then f.Close()
         End Try
     End Sub
 

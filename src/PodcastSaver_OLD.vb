@@ -57,7 +57,9 @@ Friend Class PodcastSaver_OLD
 
 
     Public Sub DownloadQuietly()
-        ' Any failure ends this method with no message and no summary.
+        ' Any failure ends this method with a message and no summary.
+        Dim sr As System.IO.Stream = Nothing
+        Dim f As System.IO.Stream = Nothing
         Try
             Dim Buffer() As Byte
             Dim BytesRead%
@@ -74,11 +76,11 @@ Friend Class PodcastSaver_OLD
             End If
             Dim wr As System.Net.WebRequest = System.Net.WebRequest.Create(Me.Podcast.Url)
             Dim tmpResp As System.Net.WebResponse = wr.GetResponse
-            Dim sr As System.IO.Stream = tmpResp.GetResponseStream
+            sr = tmpResp.GetResponseStream
             Dim Fil As New System.IO.FileInfo(FilePath)
             ' Any existing file at FilePath is replaced.
             If Fil.Exists Then Fil.Delete()
-            Dim f As System.IO.Stream = System.IO.File.Create(FilePath)
+            f = System.IO.File.Create(FilePath)
             Buffer = New Byte(1023) {}
             count = 0
             PercentDone = -1
@@ -116,11 +118,17 @@ Friend Class PodcastSaver_OLD
             Me._msg = ""
 
         Catch ex As Exception
+            MessageBox.Show("Error in Download Podcast: " & vbCrLf & vbCrLf & ex.ToString)
+        Finally
+            If Not sr Is Nothing Then sr.Close()
+            If Not f Is Nothing Then f.Close()
         End Try
     End Sub
 
 
     Public Sub Download()
+        Dim sr As System.IO.Stream = Nothing
+        Dim f As System.IO.Stream = Nothing
         Try
             ' The window is shown and refreshed before the request, so it is visible while
             ' GetResponse waits for the server.
@@ -154,11 +162,11 @@ Friend Class PodcastSaver_OLD
             'that as a stream
             Dim wr As System.Net.WebRequest = System.Net.WebRequest.Create(Me.Podcast.Url)
             Dim tmpResp As System.Net.WebResponse = wr.GetResponse
-            Dim sr As System.IO.Stream = tmpResp.GetResponseStream
+            sr = tmpResp.GetResponseStream
 
             'We need a file stream to save the 
             'download to
-            Dim f As System.IO.Stream = System.IO.File.Create(FilePath)
+            f = System.IO.File.Create(FilePath)
 
             'This chunk of code initializes the 
             'buffer, counts, etc.
@@ -241,6 +249,10 @@ Friend Class PodcastSaver_OLD
 
         Catch ex As Exception
             MessageBox.Show("Error in Download Podcast: " & vbCrLf & vbCrLf & ex.ToString)
+            If Not Downloading Is Nothing Then Downloading.Close()
+        Finally
+            If Not sr Is Nothing Then sr.Close()
+            If Not f Is Nothing Then f.Close()
         End Try
     End Sub
 
@@ -249,6 +261,8 @@ Friend Class PodcastSaver_OLD
     ''' DownloadTime so the owning window can read it afterwards.
     ''' </summary>
     Public Sub DownloadCalledFromForm()
+        Dim sr As System.IO.Stream = Nothing
+        Dim f As System.IO.Stream = Nothing
         Try
             'Lets start the download by 
             'getting the web response from
@@ -256,11 +270,11 @@ Friend Class PodcastSaver_OLD
             'that as a stream
             Dim wr As System.Net.WebRequest = System.Net.WebRequest.Create(Me.Podcast.Url)
             Dim tmpResp As System.Net.WebResponse = wr.GetResponse
-            Dim sr As System.IO.Stream = tmpResp.GetResponseStream
+            sr = tmpResp.GetResponseStream
 
             'We need a file stream to save the 
             'download to
-            Dim f As System.IO.Stream = System.IO.File.Create(FilePath)
+            f = System.IO.File.Create(FilePath)
 
             'This chunk of code initializes the 
             'buffer, counts, etc.
@@ -314,6 +328,9 @@ Friend Class PodcastSaver_OLD
 
         Catch ex As Exception
             MessageBox.Show("Error in Download Podcast: " & vbCrLf & vbCrLf & ex.ToString)
+        Finally
+            If Not sr Is Nothing Then sr.Close()
+            If Not f Is Nothing Then f.Close()
         End Try
     End Sub
 

@@ -90,6 +90,57 @@ Public Class PodcastListTests
         End Using
     End Sub
 
+    ''' <summary>Serves one response that declares 100000 bytes, sends 3000, then resets the connection.</summary>
+    Private Shared Function DroppingServer() As String
+        Dim listener As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
+        listener.Start()
+        Dim worker As New Threading.Thread(Sub()
+                                               Dim client As Net.Sockets.Socket = listener.AcceptSocket()
+                                               client.Receive(New Byte(4095) {})
+                                               client.Send(Text.Encoding.ASCII.GetBytes("HTTP/1.1 200 OK" & vbCrLf & "Content-Length: 100000" & vbCrLf & vbCrLf))
+                                               client.Send(New Byte(2999) {})
+                                               Threading.Thread.Sleep(500)
+                                               client.LingerState = New Net.Sockets.LingerOption(True, 0)
+                                               client.Close()
+                                               listener.Stop()
+                                           End Sub)
+        worker.IsBackground = True
+        worker.Start()
+        Return "http://127.0.0.1:" & CType(listener.LocalEndpoint, Net.IPEndPoint).Port & "/drop.mp3"
+    End Function
+
+    <Fact>
+    Public Sub AFailedDownloadIsReportedOnceKeepsTheBytesThatCameAndItsWindowStillCloses()
+        Using server As New LocalServer
+            Dim main As frmContainer = StartMainForm()
+            Dim list As frmPodcasts = ListPodcasts(main, server.Add("feed.xml", Rss("Demo", server.Root, "", DroppingServer())))
+            Dim p As Podcast = CType(list.lstPodcasts.SelectedItem, Podcast)
+            Dim boxes As Integer = 0
+            Dim closer As Windows.Forms.Timer = Nothing
+            closer = WhenShown(Function(f) f.GetType.Name = "MessageBoxForm", Sub(f)
+                                                                                  boxes += 1
+                                                                                  f.DialogResult = DialogResult.OK
+                                                                                  closer.Start()
+                                                                              End Sub)
+            list.btnDownload.PerformClick()
+            Assert.True(WaitFor(Function() boxes > 0))
+            WaitFor(Function() False, 3)
+            closer.Stop()
+            Assert.Equal(1, boxes)
+            Assert.Equal(3000, New FileInfo(Path.Combine(Globals.PodcastDirectory, "drop.mp3")).Length)
+            p.Ps.Downloading.BeginInvoke(New MethodInvoker(AddressOf p.Ps.Downloading.Close))
+            Assert.True(WaitFor(Function() main.DownloadFormsCollection.Count = 0))
+
+            ' A podcast that is not there at all.
+            Dim missing As New Podcast
+            missing.Url = server.Root & "missing.mp3"
+            Dim said As String = AnswerMessageBox(DialogResult.OK, Sub() missing.Download_threaded(Path.Combine(Globals.DataDirectory, "missing.mp3")))
+            Assert.Contains("404", said)
+            missing.Ps.Downloading.BeginInvoke(New MethodInvoker(AddressOf missing.Ps.Downloading.Close))
+            Assert.True(WaitFor(Function() main.DownloadFormsCollection.Count = 0))
+        End Using
+    End Sub
+
     <Fact>
     Public Sub CancelStopsALargerDownloadAndClosesItsWindow()
         Using server As New LocalServer
@@ -161,8 +212,10 @@ Public Class PodcastListTests
             AddHandler r.channelRetrievalComplete, Sub(c, i) seen.Add(i & ":" & If(c Is Nothing, "-", c.ChannelTitle))
             AddHandler r.AllChannelDataRetrieved, Sub(l) ended = l
 
-            r.RetrieveFirstList()
+            ' The missing feed's network error is shown.
+            Dim said As String = AnswerMessageBox(DialogResult.OK, Sub() r.RetrieveFirstList())
             Assert.True(WaitFor(Function() ended IsNot Nothing))
+            Assert.Contains(server.Root & "missing.xml", said)
             Assert.Same(subs, ended)
             Assert.Equal({"0:A", "1:-", "2:B"}, seen)
             Assert.Equal("B", subs.GetPodcast(2).Title)

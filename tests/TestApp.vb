@@ -79,7 +79,7 @@ Module TestApp
         Return WhenShown(Function(f) TypeOf f Is T, Sub(f) act(DirectCast(f, T)))
     End Function
 
-    ''' <summary>Answers the next message box with answer and returns what it said, once it has closed.</summary>
+    ''' <summary>Answers the next message box, on any thread, with answer and returns what it said, once it has closed.</summary>
     Function AnswerMessageBox(ByVal answer As DialogResult, ByVal opensIt As Action) As String
         Dim said As String = Nothing
         WhenShown(Function(f) f.GetType.Name = "MessageBoxForm",
@@ -88,6 +88,7 @@ Module TestApp
                       f.DialogResult = answer
                   End Sub)
         opensIt()
+        WaitFor(Function() said IsNot Nothing)
         Return said
     End Function
 
