@@ -51,9 +51,9 @@ Imports System.IO
     End Sub
 
     Friend Sub GetItemsFromListbox(ByVal lb As ListBox)
+        Me.Clear()
         If lb.Items.Count > 0 Then
             Dim rstat As RadioStation
-            Me.Clear()
             For Each rstat In lb.Items
                 Add(rstat)
             Next

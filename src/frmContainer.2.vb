@@ -38,10 +38,10 @@ Partial Public Class frmContainer
                     Me.Top = Max(thesettings.MainWindowTop, 0)
                     Me.Width = thesettings.MainWindowWidth
                     Me.Height = thesettings.MainWindowHeight
-                    PodcastDirectory = thesettings.PodcastDirectory
-                    StartupSubscriptionFileName = thesettings.StartupSubscriptionFileName
-                    Me.CurrentSubscriptionListFilename = thesettings.StartupSubscriptionFileName
                 End If
+                PodcastDirectory = thesettings.PodcastDirectory
+                StartupSubscriptionFileName = thesettings.StartupSubscriptionFileName
+                Me.CurrentSubscriptionListFilename = thesettings.StartupSubscriptionFileName
             End If
             '-- because radio also uses a subscription list, and if the list is updated in the
             '   menu (or elsewhere) and a podcasts is NEXT downloaded,
@@ -418,6 +418,8 @@ Partial Public Class frmContainer
                 s += ControlChars.CrLf & ControlChars.CrLf & "You are already subscribed."
                 MessageBox.Show(s)
             End If
+        Catch ex As Xml.XmlException
+            MessageBox.Show("Unable to add this subscription because an XML error has occurred. The most likely cause is a badly formed XML file at the remote server.")
         Catch
         Finally
             UpdateSubscriptionCount()

@@ -182,6 +182,7 @@ Partial Public Class frmContainer
             'reflect changes
             PopulateSubcriptionListFromListBox(lstSubscriptions, CurrentSubscriptionList)
         End If
+        dlgEditFeedName.Dispose()
     End Sub
 
     Private Sub mnuChangeSubscriptionDisplayName_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuCtxtEditSubscription.Click
@@ -391,6 +392,7 @@ Partial Public Class frmContainer
             'update listbox item
             lstStations.Items(intSelectedIndex) = currentRadioStation
         End If
+        dlgEditRadioStation.Dispose()
     End Sub
 
 #End Region

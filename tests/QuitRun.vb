@@ -38,6 +38,12 @@ Module QuitRun
                                     frmContainer.AudioPlayerDisplay.PlaySinglePodcastWithRadio("http://127.0.0.1:9/p.mp3", New Podcast, "Channel", "p.mp3")
                                     frmContainer.AudioPlayerDisplay.FloatingSinglePodcastTuner.Location = New Drawing.Point(50, 60)
                                     f.mnuDblClickOpensPodcastList.PerformClick()
+                                ElseIf args.Length > 0 AndAlso args(0) = "second" Then
+                                    FileDialogs.WhenFileDialog(Path.Combine(Globals.DataDirectory, "other.sub"))
+                                    f.mnuSaveSubscriptionFileAs.PerformClick()
+                                    Dim s As New Subscription
+                                    s.FeedUrl = "http://127.0.0.1:9/other.xml"
+                                    f.lstSubscriptions.Items.Add(s)
                                 End If
                                 f.btnQuit.PerformClick()
                             End Sub

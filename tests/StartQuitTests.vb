@@ -46,6 +46,13 @@ Public Class StartQuitTests
         Assert.Equal("http://127.0.0.1:9/stream", second("stations"))
         Assert.Equal("http://127.0.0.1:9/directory", second("sites"))
         Assert.Equal("50,60", second("single"))
+
+        ' The second run saved its list as another file. Quit maximised (Xvfb has no window manager
+        ' to maximise it), the next start still opens that file.
+        Dim settings As String = Path.Combine(data, "Settings.xml")
+        File.WriteAllText(settings, File.ReadAllText(settings).Replace(">Normal<", ">Maximized<"))
+        Dim third = RunProgram(home, "third")
+        Assert.Equal("http://127.0.0.1:9/feed.xml,http://127.0.0.1:9/other.xml", third("subscriptions"))
     End Sub
 
     <Fact>

@@ -79,6 +79,11 @@ Public Class StationTests
         AnswerMessageBox(DialogResult.Yes, Sub() Main.btnDeleteAllRadioStations.PerformClick())
         Assert.Equal("0", Main.lblStationCount.Text)
         Assert.Equal(0, New RadioStationList().Load("").Count)
+
+        ' Deleting the last station one by one empties the list too.
+        AddStation("Jazz")
+        Main.mnuDeleteStation.PerformClick()
+        Assert.Equal(0, RadioStations.Count)
     End Sub
 
     <Fact>

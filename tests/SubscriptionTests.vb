@@ -50,6 +50,8 @@ Public Class SubscriptionTests
         AddSubscription("")
         Dim said As String = AnswerMessageBox(DialogResult.OK, Sub() AddSubscription(a))
         Assert.Contains("You are already subscribed.", said)
+        said = AnswerMessageBox(DialogResult.OK, Sub() AddSubscription(Server.Add("bad.xml", "<rss><channel>")))
+        Assert.Contains("an XML error has occurred", said)
         Assert.Equal("Channel B,Channel A", Titles())
         Assert.Equal(1, Main.lstSubscriptions.SelectedIndex)
     End Sub
