@@ -178,7 +178,8 @@ Class DisplayAudioPlayer
     End Sub
 
     Sub DisplayFloatingSinglePodcastTuner(ByVal Fname As String)
-        ' This flag, not the field, decides whether a new floating tuner is created.
+        ' This flag, not the field, decides whether a new floating tuner is created. If the flag is
+        ' set but the field is Nothing, nothing is shown and nothing plays.
         If FloatingSinglePodcastRadioOpen = False Then
             FloatingSinglePodcastTuner = New frmSinglePodcastTuner2(Fname)
             FloatingSinglePodcastTuner.TopMost = True

@@ -56,8 +56,10 @@ Friend Class HTMLPageRetriever
             Try
                 ' Response the resource indicated by the URL
                 resp = req.GetResponse()
+            Catch e As System.Net.WebException
+                Throw
             Catch e As Exception
-                If TypeOf e Is System.Net.WebException Then Throw
+
             End Try
             ' If the response is Nothing then something was wrong. So it's not necessary to open the stream
             If Not resp Is Nothing Then

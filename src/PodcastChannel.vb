@@ -179,8 +179,8 @@ Imports System.Diagnostics
     ''' <summary>
     ''' Each value comes from the first matching element anywhere in the document. InnerXml keeps
     ''' markup and entity escapes as written in the feed. The link alone is read as text, so an
-    ''' escaped ampersand in its query string opens as &amp;. A missing element leaves the old value
-    ''' in place, and an error partway through keeps the fields already set.
+    ''' escaped ampersand in its query string opens as a plain ampersand. A missing element leaves
+    ''' the old value in place, and an error partway through keeps the fields already set.
     ''' </summary>
     Public Sub GetRssChannelData(ByVal xmlDoc As Xml.XmlDocument)
         Try

@@ -3,10 +3,10 @@ Public Class PodcastDownloadInfo
 
     ''' <summary>
     ''' Shared, so it is not serialized with an instance. Every constructor increments this one
-    ''' counter and keeps its new value as the instance's ID.
+    ''' counter and keeps its new value as the instance's ID, which is not saved either.
     ''' </summary>
     Private Shared _id As Long
-    Private _instanceid As Long
+    <NonSerialized()> Private _instanceid As Long
     Public DownloadStartTime As DateTime
     Public DownloadEndTime As DateTime
     Public QueueForImmediateDownload As Boolean = False
@@ -17,8 +17,7 @@ Public Class PodcastDownloadInfo
     Public TimeToKeep As TimeSpan
 
     Public Sub New(ByVal p As Podcast)
-        Me._id += 1
-        _instanceid = _id
+        _instanceid = Threading.Interlocked.Increment(_id)
     End Sub
 
     Public ReadOnly Property ID() As Long

@@ -267,7 +267,7 @@ Public Class PodcastSaver
             If Not f Is Nothing Then f.Close()
             ' The window belongs to this thread: without a message loop here it no longer repaints
             ' or takes a click once the download ends or fails. The loop ends when the user closes it.
-            If Not Downloading Is Nothing AndAlso Not Downloading.IsDisposed Then Application.Run(Downloading)
+            If Not Downloading Is Nothing AndAlso Downloading.Visible Then Application.Run(Downloading)
         End Try
     End Sub
 

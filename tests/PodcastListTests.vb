@@ -117,17 +117,18 @@ Public Class PodcastListTests
             Dim p As Podcast = CType(list.lstPodcasts.SelectedItem, Podcast)
             Dim boxes As Integer = 0
             Dim closer As Windows.Forms.Timer = Nothing
-            closer = WhenShown(Function(f) f.GetType.Name = "MessageBoxForm", Sub(f)
-                                                                                  boxes += 1
-                                                                                  f.DialogResult = DialogResult.OK
-                                                                                  closer.Start()
-                                                                              End Sub)
+            closer = WhenShown(Function(f) f.GetType.Name = "MessageBoxForm" AndAlso f.DialogResult = DialogResult.None,
+                               Sub(f)
+                                   boxes += 1
+                                   f.DialogResult = DialogResult.OK
+                                   closer.Start()
+                               End Sub)
             list.btnDownload.PerformClick()
             Assert.True(WaitFor(Function() boxes > 0))
             WaitFor(Function() False, 3)
             closer.Stop()
             Assert.Equal(1, boxes)
-            Assert.Equal(3000, New FileInfo(Path.Combine(Globals.PodcastDirectory, "drop.mp3")).Length)
+            Assert.True(WaitFor(Function() New FileInfo(Path.Combine(Globals.PodcastDirectory, "drop.mp3")).Length = 3000))
             p.Ps.Downloading.BeginInvoke(New MethodInvoker(AddressOf p.Ps.Downloading.Close))
             Assert.True(WaitFor(Function() main.DownloadFormsCollection.Count = 0))
 

@@ -39,6 +39,7 @@ Public Class WindowsMediaPlayerClass
             Return _state
         End Get
         Set(ByVal value As WMPPlayState)
+            If _state = value Then Return
             _state = value
             RaiseEvent PlayStateChange(value)
         End Set
