@@ -35,17 +35,12 @@ Class DisplayAudioPlayer
             dlg.Filter = "MP3 files; WMA files (*.mp3;*.wma)|*.mp3;*.wma|MP3 files (*.mp3)|*.mp3|Windows Media files (*.wma)|*.wma|all files (*.*)|*.*"
             ' The dialog returns OK only for a file that exists.
             dlg.CheckFileExists = 1
-            ' An exception from the dialog or from starting playback goes on to the message box
-            ' below.
-            Try
-                Dim dr As DialogResult = DialogResult.None
-                dr = dlg.ShowDialog
-                If dr = DialogResult.OK Then
-                    PlayLocalFileWithRadio(dlg.FileName)
-                End If
-            Catch ex As Exception
-                Throw
-            End Try
+            ' An exception from the dialog or from starting playback goes to the message box below.
+            Dim dr As DialogResult = DialogResult.None
+            dr = dlg.ShowDialog
+            If dr = DialogResult.OK Then
+                PlayLocalFileWithRadio(dlg.FileName)
+            End If
         Catch ex As Exception
             MessageBox.Show("Error in 'btnPlayPodcastFile':" & Chr(13) & Chr(10) & Chr(13) & Chr(10) & ex.ToString)
         End Try

@@ -109,8 +109,6 @@ Public Class PodcastSaver
 
             Loop While BytesRead > 0
 
-            sr.Close()
-            f.Close()
             Dim downloadendtime As Date
             downloadendtime = Now
 
@@ -222,9 +220,6 @@ Public Class PodcastSaver
                 RaiseEvent BytesRead(count)
             Loop While BytesRead > 0
 
-            sr.Close()
-            f.Close()
-
             downloadendtime = Now
 
             Dim dtime As TimeSpan = downloadendtime.Subtract(downloadstarttime)
@@ -309,9 +304,6 @@ Public Class PodcastSaver
                 count += BytesRead
                 RaiseEvent BytesRead(count)
             Loop While BytesRead > 0
-
-            sr.Close()
-            f.Close()
 
             downloadendtime = Now
 

@@ -108,8 +108,6 @@ Friend Class PodcastSaver_OLD
 
             Loop While BytesRead > 0
 
-            sr.Close()
-            f.Close()
             Dim downloadendtime As Date
             downloadendtime = Now
 
@@ -207,9 +205,6 @@ Friend Class PodcastSaver_OLD
                 RaiseEvent BytesRead(count)
             Loop While BytesRead > 0
 
-            sr.Close()
-            f.Close()
-
             ' The window closes whether the loop ended at end of stream or by a stop.
             Downloading.Close()
             downloadendtime = Now
@@ -294,9 +289,6 @@ Friend Class PodcastSaver_OLD
                 count += BytesRead
                 RaiseEvent BytesRead(count)
             Loop While BytesRead > 0
-
-            sr.Close()
-            f.Close()
 
             downloadendtime = Now
 

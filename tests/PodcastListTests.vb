@@ -115,19 +115,13 @@ Public Class PodcastListTests
             Dim main As frmContainer = StartMainForm()
             Dim list As frmPodcasts = ListPodcasts(main, server.Add("feed.xml", Rss("Demo", server.Root, "", DroppingServer())))
             Dim p As Podcast = CType(list.lstPodcasts.SelectedItem, Podcast)
-            Dim boxes As Integer = 0
-            Dim closer As Windows.Forms.Timer = Nothing
-            closer = WhenShown(Function(f) f.GetType.Name = "MessageBoxForm" AndAlso f.DialogResult = DialogResult.None,
-                               Sub(f)
-                                   boxes += 1
-                                   f.DialogResult = DialogResult.OK
-                                   closer.Start()
-                               End Sub)
+            Dim boxes As New List(Of Form)
+            Dim closer As Windows.Forms.Timer = CountMessageBoxes(boxes)
             list.btnDownload.PerformClick()
-            Assert.True(WaitFor(Function() boxes > 0))
+            Assert.True(WaitFor(Function() boxes.Count > 0))
             WaitFor(Function() False, 3)
             closer.Stop()
-            Assert.Equal(1, boxes)
+            Assert.Single(boxes)
             Assert.True(WaitFor(Function() New FileInfo(Path.Combine(Globals.PodcastDirectory, "drop.mp3")).Length = 3000))
             p.Ps.Downloading.BeginInvoke(New MethodInvoker(AddressOf p.Ps.Downloading.Close))
             Assert.True(WaitFor(Function() main.DownloadFormsCollection.Count = 0))

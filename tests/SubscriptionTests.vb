@@ -155,16 +155,11 @@ Public Class SubscriptionTests
         Try
             AddSubscription(Feed("A"))
             ' No box may show; any that does is counted and closed.
-            Dim boxes As Integer = 0
-            Dim closer As Windows.Forms.Timer = Nothing
-            closer = WhenShown(Function(f) f.GetType.Name = "MessageBoxForm", Sub(f)
-                                                                                  boxes += 1
-                                                                                  f.DialogResult = DialogResult.OK
-                                                                                  closer.Start()
-                                                                              End Sub)
+            Dim boxes As New List(Of Form)
+            Dim closer As Windows.Forms.Timer = CountMessageBoxes(boxes)
             Main.btnVisitWebsite.PerformClick()
             closer.Stop()
-            Assert.Equal(0, boxes)
+            Assert.Empty(boxes)
             Assert.True(WaitFor(Function() File.Exists(log) AndAlso File.ReadAllText(log) = "http://127.0.0.1:9/A" & vbLf))
         Finally
             Environment.SetEnvironmentVariable("PATH", oldPath)

@@ -92,6 +92,18 @@ Module TestApp
         Return said
     End Function
 
+    ''' <summary>Answers each message box that shows, on any thread, and adds it to boxes, until the returned timer is stopped.</summary>
+    Function CountMessageBoxes(ByVal boxes As List(Of Form)) As Windows.Forms.Timer
+        Dim closer As Windows.Forms.Timer = Nothing
+        closer = WhenShown(Function(f) f.GetType.Name = "MessageBoxForm" AndAlso Not boxes.Contains(f),
+                           Sub(f)
+                               boxes.Add(f)
+                               f.DialogResult = DialogResult.OK
+                               closer.Start()
+                           End Sub)
+        Return closer
+    End Function
+
     ''' <summary>Pumps messages until done is true or the seconds run out.</summary>
     Function WaitFor(ByVal done As Func(Of Boolean), Optional ByVal seconds As Integer = 10) As Boolean
         Dim limit As DateTime = DateTime.Now.AddSeconds(seconds)
