@@ -253,7 +253,6 @@ Imports System.Diagnostics
             Dim nodelist0 As Xml.XmlNodeList
             Dim p As Podcast
             Dim url_test As String
-            Dim ghostvar As Integer
             ' Element names are matched case-sensitively, but enclosure attribute names are
             ' lowered first. When an item repeats an element, the last one wins.
             For Each xnode In nodelist
@@ -300,7 +299,6 @@ Imports System.Diagnostics
                     url_test = p.Url.Substring(0, 4)
                     If url_test.ToLower = "http" Then
                         AddPodcast(p)
-                        ghostvar += 1
                     End If
                 End If
 

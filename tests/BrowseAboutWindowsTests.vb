@@ -1,4 +1,4 @@
-''' <summary>Issue: browse the web for podcasts, About, Windows menu, double-click preference, list tabs.</summary>
+''' <summary>Tests of browsing the web for podcasts, About, Windows menu, double-click preference, list tabs.</summary>
 Public Class BrowseAboutWindowsTests
     Implements IDisposable
 

@@ -1,4 +1,4 @@
-''' <summary>Issue: the podcast list window, playing a listed podcast, downloads.</summary>
+''' <summary>Tests of the podcast list window, playing a listed podcast, downloads.</summary>
 Public Class PodcastListTests
 
     ''' <summary>Subscribes to url through Add Subscription... and lists its podcasts.</summary>

@@ -1,6 +1,6 @@
 Imports System.Diagnostics
 
-''' <summary>Issue: build and start; Quit saves and the next start restores.</summary>
+''' <summary>Tests of the start: Quit saves and the next start restores.</summary>
 Public Class StartQuitTests
 
     ''' <summary>Runs the program's Sub Main in a child process with HOME at home; returns what it printed.</summary>

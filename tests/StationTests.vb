@@ -1,4 +1,4 @@
-''' <summary>Issue: the internet radio station list on the main window.</summary>
+''' <summary>Tests of the internet radio station list on the main window.</summary>
 Public Class StationTests
     Implements IDisposable
 

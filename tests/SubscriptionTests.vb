@@ -1,4 +1,4 @@
-''' <summary>Issue: podcast subscriptions on the main window.</summary>
+''' <summary>Tests of podcast subscriptions on the main window.</summary>
 Public Class SubscriptionTests
     Implements IDisposable
 

@@ -1,4 +1,4 @@
-''' <summary>Issue: the radio tuners and player windows, opened as the main window opens them.</summary>
+''' <summary>Tests of the radio tuners and player windows, opened as the main window opens them.</summary>
 Public Class TunerTests
 
     Private Shared Function Url(ByVal p As frmPlayer) As String

@@ -373,7 +373,7 @@ Partial Public Class frmContainer
         txtChannelDescription.Text = CType(lstSubscriptions.SelectedItem, Subscription).Channel.ChannelDescription.Trim
         Me.Text = CType(lstSubscriptions.SelectedItem, Subscription).Channel.ChannelTitle.Trim
     End Sub
-    Private Sub btnAddSubscription_THREADED_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnAddSubscription.Click
+    Private Sub btnAddSubscription_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnAddSubscription.Click
         Dim subscription1 As New frmSubscription
         Dim doc As New Xml.XmlDocument
         doc.XmlResolver = Nothing
