@@ -20,6 +20,9 @@ Public Class frmDownloading
         Me.ClientSize = New Size(384, 150)
         AddCaption("Saving to:", 12)
         txtFilePath.ReadOnly = True
+        ' Not a tab stop, so the window takes focus without a text caret: Mono keeps one caret
+        ' for all threads, and this window runs on the download's thread.
+        txtFilePath.TabStop = False
         txtFilePath.SetBounds(84, 10, 288, 20)
         AddCaption("File size:", 40)
         lblFilesize.SetBounds(84, 40, 288, 16)
