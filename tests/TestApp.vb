@@ -47,10 +47,18 @@ Module TestApp
         Return Globals.MainForm
     End Function
 
-    ''' <summary>Disposes every open window without Closing: the main window's Closing ends the process.</summary>
+    ''' <summary>
+    ''' Disposes every open window without Closing: the main window's Closing ends the process. A
+    ''' window of another thread (a download's) is closed on its own thread.
+    ''' </summary>
     Sub CloseAll()
-        For Each f As Form In Application.OpenForms.Cast(Of Form).Reverse.ToList
-            f.Dispose()
+        For Each f As Form In OpenFormsNow().AsEnumerable.Reverse
+            If f.InvokeRequired Then
+                f.BeginInvoke(New MethodInvoker(AddressOf f.Close))
+                WaitFor(Function() f.IsDisposed)
+            Else
+                f.Dispose()
+            End If
         Next
         Application.DoEvents()
     End Sub
@@ -63,7 +71,7 @@ Module TestApp
         Dim tm As New Windows.Forms.Timer
         tm.Interval = 50
         AddHandler tm.Tick, Sub()
-                                For Each f As Form In Application.OpenForms
+                                For Each f As Form In OpenFormsNow()
                                     If f.Visible AndAlso pick(f) Then
                                         tm.Stop()
                                         act(f)
@@ -73,6 +81,16 @@ Module TestApp
                             End Sub
         tm.Start()
         Return tm
+    End Function
+
+    ''' <summary>The open forms, copied again when another thread opens or closes one meanwhile.</summary>
+    Function OpenFormsNow() As List(Of Form)
+        Do
+            Try
+                Return Application.OpenForms.Cast(Of Form).ToList
+            Catch ex As InvalidOperationException
+            End Try
+        Loop
     End Function
 
     Function WhenShown(Of T As Form)(ByVal act As Action(Of T)) As Windows.Forms.Timer
