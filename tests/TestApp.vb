@@ -97,7 +97,7 @@ Module TestApp
         Return WhenShown(Function(f) TypeOf f Is T, Sub(f) act(DirectCast(f, T)))
     End Function
 
-    ''' <summary>Answers the next message box, on any thread, with answer and returns what it said, once it has closed.</summary>
+    ''' <summary>Answers the next message box, on any thread, with answer and returns what it said; a box of another thread may still be closing.</summary>
     Function AnswerMessageBox(ByVal answer As DialogResult, ByVal opensIt As Action) As String
         Dim said As String = Nothing
         WhenShown(Function(f) f.GetType.Name = "MessageBoxForm",
